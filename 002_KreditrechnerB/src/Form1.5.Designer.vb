@@ -1,0 +1,53 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents LVName As C1.Win.C1Input.C1TextBox
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Combo8 As System.Windows.Forms.ComboBox
+    Friend WithEvents Label47 As System.Windows.Forms.Label
+    Friend WithEvents LVRate As C1.Win.C1Input.C1TextBox
+    Friend WithEvents Label46 As System.Windows.Forms.Label
+    Friend WithEvents LVDatum As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox10 As System.Windows.Forms.GroupBox
+    Friend WithEvents LVRendite As C1.Win.C1Input.C1TextBox
+    Friend WithEvents Label35 As System.Windows.Forms.Label
+    Friend WithEvents Ablaufleistung As C1.Win.C1Input.C1TextBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents RadioButton12 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton13 As System.Windows.Forms.RadioButton
+    Friend WithEvents Ablaufdatum As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents GroupBox9 As System.Windows.Forms.GroupBox
+    Friend WithEvents AnzMon As C1.Win.C1Input.C1TextBox
+    Friend WithEvents Ratenddatum As C1.Win.C1Input.C1DateEdit
+    Friend WithEvents RadioButton11 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton10 As System.Windows.Forms.RadioButton
+    Friend WithEvents GroupBox8 As System.Windows.Forms.GroupBox
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents DynAnzahl As C1.Win.C1Input.C1TextBox
+    Friend WithEvents check2 As System.Windows.Forms.CheckBox
+    Friend WithEvents RadioButton7 As System.Windows.Forms.RadioButton
+    Friend WithEvents Dynproz As C1.Win.C1Input.C1TextBox
+    Friend WithEvents DynEuro As C1.Win.C1Input.C1TextBox
+    Friend WithEvents RadioButton9 As System.Windows.Forms.RadioButton
+    Friend WithEvents RadioButton8 As System.Windows.Forms.RadioButton
+    Friend WithEvents Berechnen As System.Windows.Forms.ToolStripButton
+    Friend WithEvents p As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
+    Friend WithEvents TaschenrechnerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents sst As System.Windows.Forms.StatusStrip
+    Friend WithEvents TTs As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents ToolStripStatusLabel1 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents fgS As C1.Win.C1FlexGrid.C1FlexGrid
+    Friend WithEvents Book As C1.C1Excel.C1XLBook
+    Friend WithEvents PictureBox2 As System.Windows.Forms.PictureBox
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HilfeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ImpressumToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents NutzungsbestimmungenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UpdateToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+End Class

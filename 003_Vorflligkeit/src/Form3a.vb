@@ -1,0 +1,6 @@
+''' <summary>
+''' Code part of the calendar form, which shows a 3 by 3 month grid.
+''' </summary>
+Public Class Form3a
+
+End Class
