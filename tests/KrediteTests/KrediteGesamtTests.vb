@@ -1,0 +1,61 @@
+Imports Kredite_Gesamt
+
+''' <summary>The start menu (001) as a user runs it.</summary>
+Public Class KrediteGesamtTests
+
+    ''' <summary>The menu window opens behind the expiry check, answered Yes as NOTES.md tells.</summary>
+    Private Function Menu() As Form1
+        Dim f As New Form1
+        f.Show()
+        Return f
+    End Function
+
+    <Fact>
+    Public Sub Start_AsksTheExpiryCheck_AndYesLeadsToTheMenu()
+        Ui.Run(Sub()
+                   Dim f = Menu()
+                   Assert.Equal({"Die Programmversion ist ungültig. Prüfen Sie, ob ein Update existiert"}, Ui.Seen.Take(1))
+                   Assert.StartsWith("Fehler: ", Ui.Seen(1))
+                   Assert.True(f.Visible)
+                   Assert.Contains("Multi-Kreditrechner", f.ToolTip1.GetToolTip(f.Button11))
+                   f.Close()
+               End Sub, "Yes", "OK")
+    End Sub
+
+    <Fact>
+    Public Sub HelpItems_GoToProcessStart_AndTheirCatchShowsTheError()
+        Ui.Run(Sub()
+                   Dim f = Menu()
+                   Ui.Seen.Clear()
+                   f.ImpressumToolStripMenuItem.PerformClick()
+                   Assert.Empty(Ui.Seen)
+                   f.NutzungsbestimmungenToolStripMenuItem.PerformClick()
+                   f.ToolStripMenuItem3.PerformClick()
+                   Assert.Equal(2, Ui.Seen.Where(Function(s) s.StartsWith("Fehler: ")).Count())
+                   f.Close()
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub No_AtTheExpiryCheck_EndsTheProgram()
+        Dim p = Ui.Launch("KrediteGesamt.exe")
+        Dim box = Ui.Xdo("search --sync --name ""Update pr""")
+        Assert.NotNull(box)
+        Ui.Xdo("key --window " & box & " Tab")
+        Ui.Xdo("key --window " & box & " Return")
+        Assert.True(p.WaitForExit(15000))
+    End Sub
+
+    <Fact>
+    Public Sub Beenden_EndsTheProgram()
+        Dim p = Ui.Launch("KrediteGesamt.exe")
+        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""Update pr""") & " Return")
+        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""^KrediteGesamt$""") & " Return")
+        Dim menu = Ui.Xdo("search --sync --name ""^Kredit - Rechner""")
+        Assert.NotNull(menu)
+        Assert.False(p.HasExited)
+        Ui.Xdo("mousemove --window " & menu & " 90 12 click 1")
+        Ui.Xdo("mousemove --window " & menu & " 100 36 click 1")
+        Assert.True(p.WaitForExit(15000))
+    End Sub
+End Class

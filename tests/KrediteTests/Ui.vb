@@ -1,0 +1,107 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Runs test code on one UI thread and answers the programs' message boxes as a user would:
+''' each box takes the next queued answer, else OK or Yes. Other modal windows go to OnDialog.
+''' </summary>
+Public Module Ui
+    Private host As Form
+    Private failure As Exception
+    Private ReadOnly answers As New Queue(Of String)
+    ''' <summary>The text of every message box answered, in order.</summary>
+    Public ReadOnly Seen As New List(Of String)
+    Public OnDialog As Action(Of Form)
+
+    Public Sub Run(work As Action, ParamArray replies() As String)
+        If host Is Nothing Then
+            Dim ready As New ManualResetEvent(False)
+            Dim t As New Thread(Sub()
+                                    host = New Form
+                                    Dim h = host.Handle
+                                    AddHandler Application.ThreadException, Sub(s, e) failure = e.Exception
+                                    Dim tick As New Windows.Forms.Timer With {.Interval = 100}
+                                    AddHandler tick.Tick, AddressOf Answer
+                                    tick.Start()
+                                    ready.Set()
+                                    Application.Run()
+                                End Sub)
+            t.SetApartmentState(ApartmentState.STA)
+            t.IsBackground = True
+            t.Start()
+            ready.WaitOne()
+        End If
+        failure = Nothing
+        Seen.Clear()
+        answers.Clear()
+        For Each a In replies : answers.Enqueue(a) : Next
+        host.Invoke(Sub()
+                        Try
+                            work()
+                        Catch ex As Exception
+                            failure = ex
+                        End Try
+                    End Sub)
+        OnDialog = Nothing
+        If failure IsNot Nothing Then Throw New Exception(failure.ToString(), failure)
+    End Sub
+
+    Private Sub Answer(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not f.Visible OrElse Not f.Modal Then Continue For
+            If f.GetType().Name = "MessageBoxForm" Then
+                Seen.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                Dim want = If(answers.Count > 0, answers.Dequeue(), Nothing)
+                f.Controls.OfType(Of Button).First(Function(b) b.Text = want OrElse want Is Nothing AndAlso (b.Text = "OK" OrElse b.Text = "Yes")).PerformClick()
+            ElseIf OnDialog IsNot Nothing Then
+                OnDialog(f)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>Lets the UI thread's loop run for a while, so that boxes get answered.</summary>
+    Public Sub Wait(ms As Integer)
+        Dim stopAt = Now.AddMilliseconds(ms)
+        Do While Now < stopAt
+            Application.DoEvents()
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ''' <summary>The process (other than this one) whose command line names the program, waited for.</summary>
+    Public Function Started(program As String) As Process
+        For i = 1 To 100
+            For Each d In Directory.GetDirectories("/proc")
+                Dim pid As Integer
+                If Integer.TryParse(Path.GetFileName(d), pid) AndAlso pid <> Process.GetCurrentProcess().Id Then
+                    Try
+                        If File.ReadAllText(d & "/cmdline").Contains(program) Then Return Process.GetProcessById(pid)
+                    Catch
+                    End Try
+                End If
+            Next
+            Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Starts a program of the output folder in its own process, as a user does.</summary>
+    Public Function Launch(program As String) As Process
+        Dim dir = Path.GetDirectoryName(GetType(Ui).Assembly.Location)
+        Dim p = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(dir, program) & """") With {.WorkingDirectory = dir, .UseShellExecute = False})
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() If Not p.HasExited Then p.Kill()
+        Return p
+    End Function
+
+    ''' <summary>Runs xdotool and gives its first line of output.</summary>
+    Public Function Xdo(args As String) As String
+        Thread.Sleep(300)
+        Dim p = Process.Start(New ProcessStartInfo("timeout", "20 xdotool " & args) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Dim line = p.StandardOutput.ReadLine()
+        p.WaitForExit()
+        Return line
+    End Function
+End Module
