@@ -112,6 +112,10 @@ Module Barwertmodul1
         fg2.Rows.Count = n + 1
     End Sub
     Public Sub BarwertPangVAlt(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Abzins As Double, ByVal startdatum As String, ByVal rech As Byte, ByRef Vendwert As Double, ByRef fg2 As C1.Win.C1FlexGrid.C1FlexGrid) 'Prozentrechnung
+        BarwertPangVAlt(fg, Abzins, startdatum, rech, Vendwert, 0, fg2)
+    End Sub
+    ''' <summary>003 also takes the present value (summed only when rech is 1) in Barwert.</summary>
+    Public Sub BarwertPangVAlt(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Abzins As Double, ByVal startdatum As String, ByVal rech As Byte, ByRef Vendwert As Double, ByRef Barwert As Double, ByRef fg2 As C1.Win.C1FlexGrid.C1FlexGrid)
         'hier Gegenwarts-Barwert  mit Zinseszins-Formel  nach Prozentrechnung Alte Variante
         Dim jahre1 As Integer
         Dim faktor1, faktor11, faktor12 As Double
@@ -186,8 +190,8 @@ Module Barwertmodul1
                 z = tage - jahre1 * 360
                 faktor12 = ((1 + Abzins / 100) ^ jahre1) * (1 + ((Abzins / 100) * z / 360))
                 faktor11 = piszahls12 * faktor12
-                ' The ByRef result of this routine is the summed end value. The present value is
-                ' summed only in VWBW, and only when rech is 1.
+                ' Vendwert sums the end values. The present value is summed in VWBW, and only
+                ' when rech is 1.
                 Vendwert = Vendwert + faktor11
                 faktor1alt = faktor12 * (1 + ((Zins / 360) * (Abzins / 100)))
             Else
@@ -219,6 +223,7 @@ Module Barwertmodul1
             End If
         Next
         fg2.Rows.Count = n + 1
+        Barwert = VWBW
     End Sub
     Public Sub BarwertPAngVNeuBar(ByVal fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal Abzins As Double, ByVal startdatum As String, ByVal rech As Byte, ByRef Barwert As Double, ByRef fg2 As C1.Win.C1FlexGrid.C1FlexGrid)
         'hier Gegenwarts-Barwert  mit Grobberechnung neue Variante berechnung nach Barwert-Summierung

@@ -11,6 +11,8 @@ Public Class FlexPdfCreator
     Private dateiname As String = ""
     Private _images As New ArrayList
     Private _zoom As Single = 1
+    Private _kopfzeile As String = ""
+    Private _fußzeile As String = ""
 
 #Region "Konstruktor"
     Public Sub New(ByVal flex As C1FlexGrid)
@@ -39,6 +41,20 @@ Public Class FlexPdfCreator
 
             End If
         Next c
+    End Sub
+
+    ''' <summary>
+    ''' 003: every page gets the header and footer. Without page breaks (False) the "*" marks are
+    ''' passed over and the whole grid is one section.
+    ''' </summary>
+    Public Sub New(ByVal flex As C1FlexGrid, ByVal Kopfzeile As String, ByVal Fußzeile As String, Optional ByVal Seitenumbruch As Boolean = True)
+        Me.New(flex)
+        _kopfzeile = Kopfzeile
+        _fußzeile = Fußzeile
+        If Not Seitenumbruch Then
+            _images.Clear()
+            _images.Add(flex.CreateImage(flex.Rows.Fixed, flex.Cols.Fixed, flex.Rows.Count - 1, flex.Cols.Count - 1))
+        End If
     End Sub
 #End Region
 
@@ -130,6 +146,11 @@ Public Class FlexPdfCreator
 
         ' draw image
         pdf.DrawImage(imgS, rcImg)
+
+        ' header in the top margin, footer in the bottom margin
+        Dim schrift As New Font("Arial", 7)
+        pdf.DrawString(_kopfzeile, schrift, Brushes.Black, New RectangleF(rcPage.X, 18, rcPage.Width, rcPage.Y - 18))
+        pdf.DrawString(_fußzeile, schrift, Brushes.Black, New RectangleF(rcPage.X, rcPage.Bottom + 4, rcPage.Width, rcPage.Y - 12))
 
     End Sub
 #End Region

@@ -122,10 +122,10 @@ Public Class BerechnenButton
     End Sub
 
     ''' <summary>
-    ''' rb6 is not in this list, so selecting it does not run Aktion until OK is clicked.
+    ''' Selecting an option runs Aktion, which enables the group that belongs to it.
     ''' </summary>
     Private Sub rb1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rb1.CheckedChanged, rb2.CheckedChanged, rb3.CheckedChanged _
-        , rb4.CheckedChanged, rb5.CheckedChanged
+        , rb4.CheckedChanged, rb5.CheckedChanged, rb6.CheckedChanged
         Aktion()
 
     End Sub
@@ -212,8 +212,7 @@ Public Class BerechnenButton
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.Cursor = Cursors.WaitCursor
-        ' Aktion runs again because rb6 has no CheckedChanged handler, and because the accrual
-        ' date may have been edited since the last check.
+        ' Aktion runs again because the accrual date may have been edited since the last check.
         Aktion()
         If datok = True Then
             Me.Close()

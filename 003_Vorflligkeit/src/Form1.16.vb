@@ -435,7 +435,7 @@ Partial Public Class Form1
 
             If RadioButton5.Checked And CDate(Zinsbindungsdatum.Value) < CDate(Kreditdatum.Value) Then
                 Tabzeigen(1)
-                TabC.SelectedIndex = 1
+                TabC.SelectedIndex = 0
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das Kreditablösdatum muss nach dem Kreditauszahlungsdatum liegen"
                 Zinsbindungsdatum.BackColor = Color.FromArgb(255, 160, 122)
@@ -449,7 +449,7 @@ Partial Public Class Form1
             ' The remaining debt must be strictly below the loan amount. Equal is rejected.
             If RadioButton6.Checked And RSchuld.Value >= Darlehensbetrag.Value Then
                 Tabzeigen(1)
-                TabC.SelectedIndex = 1
+                TabC.SelectedIndex = 0
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Die Restschuld muss kleiner als der Darlehensbetrag sein."
                 RSchuld.BackColor = Color.FromArgb(255, 160, 122)

@@ -25,7 +25,7 @@ Partial Public Class Form1
             MsgBox("Sie müssen zuvor den Button ´Berechnen´ anklicken und die Option ´Vorfälligkeitsentschädigung´ auswählen")
             Combo6.SelectedIndex = 0
         End If
-
+        If GroupBox2.Visible Then ergebnisanzeige()
     End Sub
 
     ''' <summary>

@@ -306,7 +306,7 @@ Partial Public Class Form1
                 ' keeps the two in sync afterwards.
                 Ablösetermin.Value = Kreditdatum.Value
                 Ablösetermin.ReadOnly = True
-
+                GroupBox9.Visible = True
                 RZins.Visible = True
                 BebGeb.Visible = True
                 RZins.Visible = True

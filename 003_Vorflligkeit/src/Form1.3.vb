@@ -562,7 +562,7 @@ Partial Public Class Form1
             ' The help address is assigned once more after all other setup, so this value is the
             ' one in effect when setup finishes.
             HelpProvider1.HelpNamespace = ("https://datenbank.verlag.example/Dokument/Anzeigen/717728/ ")
-
+            öffnenstart = False
 
         Catch ex As Exception
 

@@ -194,6 +194,7 @@ Partial Public Class Form1
                     Exit For
                 End If
             Next
+            If tage = fgSteu.Rows.Count Then tage -= 1
 
             For i = 2 To fgSt.Rows.Count - 1
 
