@@ -4,6 +4,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub fgzins_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgzins.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col <> 1 Then Exit Sub
         Try
             If Len(fgzins.Item(fgzins.Row, fgzins.Col)) > 0 Then
@@ -247,6 +248,7 @@ Partial Public Class Form1
         inhalt = ""
     End Sub
     Private Sub fggebühr_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fggebühr.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fggebühr.Item(fggebühr.Row, fggebühr.Col)) > 0 Then
@@ -356,6 +358,7 @@ Partial Public Class Form1
         inhalt = ""
     End Sub
     Private Sub fgrate_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgrate.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fgrate.Item(fgrate.Row, fgrate.Col)) > 0 Then

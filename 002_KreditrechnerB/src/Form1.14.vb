@@ -65,6 +65,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub fgAusz_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgAusz.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fgAusz(fgAusz.Row, fgAusz.Col)) > 0 Then

@@ -11,6 +11,7 @@ Partial Public Class Form1
 #Region "Investitionstabelle"
 
     Private Sub fgInvEcellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgInvE.CellChanged
+        If EditorAn = False Then Exit Sub
 
         If e.Col = 1 Then
             Try
@@ -249,7 +250,7 @@ Partial Public Class Form1
         RZins.Leave, RVersicherung.Leave, SOkosten.Leave, BKosten.Leave, DBetrag.Leave, _
         Tzins.Leave, KAuszDatum.Leave, _
         LVRate.Leave, LVDatum.Leave, LVRendite.Leave, Ablaufleistung.Leave, _
-        Ablaufdatum.Leave, AnzMon.Leave, Ratenddatum.Leave, DynAnzahl.Leave, Dynproz.Leave, DynEuro.Leave
+        Ablaufdatum.Leave, AnzMon.Leave, Ratenddatum.Leave, DynAnzahl.Leave, Dynproz.Leave, DynEuro.Leave, LVName.Leave
 
 
         Try
@@ -315,7 +316,7 @@ zins.GotFocus, Disagio.GotFocus, Darlehensbetrag.GotFocus, _
         RKreditbezeichnung.GotFocus, RRatbeginndatum.GotFocus, RAuszDatum.GotFocus, RAnzahl.GotFocus, RDarlehensbetrag.GotFocus, RZins.GotFocus, _
         RVersicherung.GotFocus, SOkosten.GotFocus, BKosten.GotFocus, DBetrag.GotFocus, Tzins.GotFocus, KAuszDatum.GotFocus, _
           LVRate.GotFocus, LVDatum.GotFocus, LVRendite.GotFocus, Ablaufleistung.GotFocus, _
-        Ablaufdatum.GotFocus, AnzMon.GotFocus, Ratenddatum.GotFocus, DynAnzahl.GotFocus, Dynproz.GotFocus, DynEuro.GotFocus
+        Ablaufdatum.GotFocus, AnzMon.GotFocus, Ratenddatum.GotFocus, DynAnzahl.GotFocus, Dynproz.GotFocus, DynEuro.GotFocus, LVName.GotFocus
 
         tb = CType(sender, TextBox)
 
@@ -328,7 +329,7 @@ zins.GotFocus, Disagio.GotFocus, Darlehensbetrag.GotFocus, _
 
 
     Private Sub combo_gotfocus(sender As Object, e As EventArgs) Handles combo1.GotFocus, _
-    Combo2.GotFocus, combo5.GotFocus, Combo4.GotFocus, Combo3.GotFocus, Combo13.GotFocus, Combo12.GotFocus, combo10.GotFocus, Combo9.GotFocus, Combo11.GotFocus, Combo14.GotFocus, Combo15.GotFocus, Combo16.GotFocus, combo19.GotFocus, combo18.GotFocus, Combo17.GotFocus
+    Combo2.GotFocus, combo5.GotFocus, Combo4.GotFocus, Combo3.GotFocus, Combo13.GotFocus, Combo12.GotFocus, combo10.GotFocus, Combo9.GotFocus, Combo11.GotFocus, Combo14.GotFocus, Combo15.GotFocus, Combo16.GotFocus, combo19.GotFocus, combo18.GotFocus, Combo17.GotFocus, Combo8.GotFocus
 
         tk = CType(sender, ComboBox)
         comboindexalt = tk.SelectedIndex
@@ -351,7 +352,7 @@ zins.GotFocus, Disagio.GotFocus, Darlehensbetrag.GotFocus, _
         RadioButton6.Click, RadioButton5.Click, RadioButton4.Click, RadioButton3.Click, _
         RadioButton16.Click, RadioButton15.Click, RadioButton14.Click, RadioButton12.Click, _
         RadioButton11.Click, RadioButton10.Click, RadioButton7.Click, RadioButton9.Click, _
-        RadioButton8.Click, RadioButton2.Click, RadioButton1.Click
+        RadioButton8.Click, RadioButton2.Click, RadioButton1.Click, RadioButton13.Click
         ' Clicks during öffnenstart do not count as user edits.
         If öffnenstart = False Then
             datenänderung = True
@@ -359,12 +360,12 @@ zins.GotFocus, Disagio.GotFocus, Darlehensbetrag.GotFocus, _
         End If
     End Sub
 
-    Private Sub checkbox_gotfocus(sender As Object, e As EventArgs) Handles CheckBox1.GotFocus, Check3.GotFocus, check2.GotFocus
+    Private Sub checkbox_gotfocus(sender As Object, e As EventArgs) Handles CheckBox1.GotFocus, Check3.GotFocus, check2.GotFocus, check1.GotFocus
         tc = CType(sender, CheckBox)
         checkindexalt = tc.Checked
     End Sub
 
-    Private Sub checkbox_leave(sender As Object, e As EventArgs) Handles CheckBox1.Leave, Check3.Leave, check2.Leave
+    Private Sub checkbox_leave(sender As Object, e As EventArgs) Handles CheckBox1.Leave, Check3.Leave, check2.Leave, check1.Leave
         tc = CType(sender, CheckBox)
         If tc.Checked <> checkindexalt Then
             datenänderung = True

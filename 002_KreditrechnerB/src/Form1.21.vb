@@ -381,7 +381,7 @@ Partial Public Class Form1
             If RadioButton5.Checked And CDate(Zinsbindungsdatum.Value) < CDate(Kreditdatum.Value) Then
                 treefarbe()
                 Tabzeigen(1)
-                TabC.SelectedIndex = 1
+                TabC.SelectedIndex = 0
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das Kreditablösdatum muss nach dem Kreditauszahlungsdatum liegen"
                 Zinsbindungsdatum.BackColor = Color.FromArgb(255, 160, 122)
@@ -396,7 +396,7 @@ Partial Public Class Form1
             If RadioButton6.Checked And RSchuld.Value >= Darlehensbetrag.Value Then
                 treefarbe()
                 Tabzeigen(1)
-                TabC.SelectedIndex = 1
+                TabC.SelectedIndex = 0
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Die Restschuld muss kleiner als der Darlehensbetrag sein."
                 RSchuld.BackColor = Color.FromArgb(255, 160, 122)

@@ -268,11 +268,11 @@ Partial Public Class Form1
             Ratenddatum.Enabled = True
         End If
     End Sub
-    Private Sub RadioButton10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton10_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton10.CheckedChanged
         rbLV2()
     End Sub
 
-    Private Sub RadioButton11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton11_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton11.CheckedChanged
         rbLV2()
     End Sub
 
@@ -297,24 +297,24 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Combo11 is enabled only together with RSVGesamtsumme.
+    ''' Combo15 is enabled only together with RSVGesamtsumme.
     ''' </summary>
     Private Sub rbRK()    '####################################NEU
         Try
             If RadioButton14.Checked = True Then 'Rate und Restschuld unverändert
                 RSVMonatsrate.Enabled = False
                 RSVGesamtsumme.Enabled = False
-                Combo11.Enabled = False
+                Combo15.Enabled = False
 
             ElseIf RadioButton15.Checked = True Then ' Monatliche Rate
                 RSVMonatsrate.Enabled = True
                 RSVGesamtsumme.Enabled = False
-                Combo11.Enabled = False
+                Combo15.Enabled = False
 
             ElseIf RadioButton16.Checked = True Then 'Restschuld (Sparverpflichtung)
                 RSVMonatsrate.Enabled = False
                 RSVGesamtsumme.Enabled = True
-                Combo11.Enabled = True
+                Combo15.Enabled = True
 
             End If
         Catch
@@ -322,15 +322,15 @@ Partial Public Class Form1
         End Try
 
     End Sub
-    Private Sub RadioButton14_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton14_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton14.CheckedChanged
         rbRK()
     End Sub
 
-    Private Sub RadioButton15_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton15_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton15.CheckedChanged
         rbRK()
     End Sub
 
-    Private Sub RadioButton16_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RadioButton16_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton16.CheckedChanged
         rbRK()
     End Sub
 

@@ -568,6 +568,7 @@ Partial Public Class Form1
             ' Assigned again after Verwaltungladen, so this value is the one in effect once
             ' loading ends.
             HelpProvider1.HelpNamespace = "https://datenbank.softwareverlag.example/Dokument/Anzeigen/717728/ "
+            öffnenstart = False
 
         Catch
             ' The bare Catch keeps the form open and shows only fehlertext. The exception itself

@@ -22,6 +22,32 @@ Public Class KrediteGesamtTests
                End Sub, "Yes", "OK")
     End Sub
 
+    ''' <summary>Clicks in the menu started from the output folder, as a user does, and finds the program started.</summary>
+    Private Sub AssertStarts(program As String, click As Action(Of Form1))
+        Ui.Run(Sub()
+                   Dim f = Menu()
+                   Environment.CurrentDirectory = AppDomain.CurrentDomain.BaseDirectory
+                   click(f)
+                   f.Close()
+               End Sub)
+        Dim p = Ui.Started(program)
+        Assert.NotNull(p)
+        p.Kill()
+        p.WaitForExit()
+    End Sub
+
+    <Fact>
+    Public Sub MultiCreditButtonAndItem_StartKreditrechnerB()
+        AssertStarts("KreditrechnerB.exe", Sub(f) f.Button11.PerformClick())
+        AssertStarts("KreditrechnerB.exe", Sub(f) f.EndkapitalToolStripMenuItem1.PerformClick())
+    End Sub
+
+    <Fact>
+    Public Sub SingleCreditButtonAndItem_StartVorfaelligkeit()
+        AssertStarts("Vorfälligkeit.exe", Sub(f) f.Button12.PerformClick())
+        AssertStarts("Vorfälligkeit.exe", Sub(f) f.AnfangskapitalToolStripMenuItem.PerformClick())
+    End Sub
+
     <Fact>
     Public Sub HelpItems_GoToProcessStart_AndTheirCatchShowsTheError()
         Ui.Run(Sub()
