@@ -471,7 +471,7 @@ Partial Class Form1
         Me.Tree.Location = New System.Drawing.Point(3, 55)
         Me.Tree.Name = "Tree"
         Me.Tree.Nodes.Add(New System.Windows.Forms.TreeNode("Kredite", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Kredit 1"), New System.Windows.Forms.TreeNode("Kredit 2"), New System.Windows.Forms.TreeNode("Kredit 3"), New System.Windows.Forms.TreeNode("Kredit 4"), New System.Windows.Forms.TreeNode("Kredit 5")}))
-        Me.Tree.Nodes.Add(New System.Windows.Forms.TreeNode("Lebensversicherungen", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Lebensversicherung 1"), New System.Windows.Forms.TreeNode("Lebensversicherung 2"), New System.Windows.Forms.TreeNode("Lebensversicherung 3"), New System.Windows.Forms.TreeNode("Lebensversicherung 4"), New System.Windows.Forms.TreeNode("Lebensversicherung 5")}))
+        Me.Tree.Nodes.Add(New System.Windows.Forms.TreeNode("LV", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("LV 1"), New System.Windows.Forms.TreeNode("LV 2"), New System.Windows.Forms.TreeNode("LV 3"), New System.Windows.Forms.TreeNode("LV 4"), New System.Windows.Forms.TreeNode("LV 5")}))
         Me.Tree.Nodes.Add(New System.Windows.Forms.TreeNode("Investments", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Investment 1"), New System.Windows.Forms.TreeNode("Investment 2"), New System.Windows.Forms.TreeNode("Investment 3"), New System.Windows.Forms.TreeNode("Investment 4"), New System.Windows.Forms.TreeNode("Investment 5")}))
         Me.Tree.Nodes.Add(New System.Windows.Forms.TreeNode("Ratenkredite", New System.Windows.Forms.TreeNode() {New System.Windows.Forms.TreeNode("Ratenkredit 1"), New System.Windows.Forms.TreeNode("Ratenkredit 2"), New System.Windows.Forms.TreeNode("Ratenkredit 3"), New System.Windows.Forms.TreeNode("Ratenkredit 4"), New System.Windows.Forms.TreeNode("Ratenkredit 5")}))
         Me.Tree.Size = New System.Drawing.Size(165, 690)
@@ -934,8 +934,8 @@ Partial Class Form1
         Me.fgstilg(0, 1) = "Datum"
         Me.fgstilg(0, 2) = "Betrag"
         Me.fgstilg(0, 3) = "Zahlungsabstand"
-        Me.fgstilg(0, 4) = "Anzahl"
-        Me.fgstilg(0, 5) = "Sofortige Tilgungsverrechnung"
+        Me.fgstilg(0, 4) = "Anz."
+        Me.fgstilg(0, 5) = "sofortige Tilgung"
         '
         'fgzins
         '
@@ -1283,7 +1283,7 @@ Partial Class Form1
         Me.fgLVSz(0, 1) = "Datum"
         Me.fgLVSz(0, 2) = "Betrag"
         Me.fgLVSz(0, 3) = "Zahlungsabstand"
-        Me.fgLVSz(0, 4) = "Anzahl"
+        Me.fgLVSz(0, 4) = "Anz."
         '
         'TabPage9
         '
@@ -1412,7 +1412,7 @@ Partial Class Form1
         Me.fgInvZ(0, 1) = "Datum"
         Me.fgInvZ(0, 2) = "Betrag"
         Me.fgInvZ(0, 3) = "Zahlungsabstand"
-        Me.fgInvZ(0, 4) = "Anzahl"
+        Me.fgInvZ(0, 4) = "Anz."
         '
         'fgInvE
         '
@@ -1641,34 +1641,34 @@ Partial Class Form1
         Me.GroupBox16.Controls.Add(Me.Combo14)
         Me.GroupBox16.Location = New System.Drawing.Point(292, 12)
         Me.GroupBox16.Name = "GroupBox16"
-        Me.GroupBox16.Size = New System.Drawing.Size(308, 110)
+        Me.GroupBox16.Size = New System.Drawing.Size(308, 106)
         Me.GroupBox16.Text = "Kosten"
         '
         'Label5
         '
         Me.Label5.AutoSize = True
-        Me.Label5.Location = New System.Drawing.Point(185, 14)
+        Me.Label5.Location = New System.Drawing.Point(190, 14)
         Me.Label5.Name = "Label5"
         Me.Label5.Text = "Verteilung"
         '
         'Label72
         '
         Me.Label72.AutoSize = True
-        Me.Label72.Location = New System.Drawing.Point(6, 35)
+        Me.Label72.Location = New System.Drawing.Point(6, 33)
         Me.Label72.Name = "Label72"
         Me.Label72.Text = "Bearbeitungskosten"
         '
         'RBebkost
         '
         Me.RBebkost.DataType = GetType(Double)
-        Me.RBebkost.Location = New System.Drawing.Point(115, 32)
+        Me.RBebkost.Location = New System.Drawing.Point(122, 30)
         Me.RBebkost.Name = "RBebkost"
         Me.RBebkost.Size = New System.Drawing.Size(50, 20)
         '
         'Label69
         '
         Me.Label69.AutoSize = True
-        Me.Label69.Location = New System.Drawing.Point(168, 35)
+        Me.Label69.Location = New System.Drawing.Point(175, 33)
         Me.Label69.Name = "Label69"
         Me.Label69.Text = "%"
         '
@@ -1676,49 +1676,49 @@ Partial Class Form1
         '
         Me.Combo11.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Combo11.Items.AddRange(New Object() {"Zinsverteilung", "sofortiger Aufwand", "Verteilung"})
-        Me.Combo11.Location = New System.Drawing.Point(185, 32)
+        Me.Combo11.Location = New System.Drawing.Point(190, 30)
         Me.Combo11.Name = "Combo11"
-        Me.Combo11.Size = New System.Drawing.Size(115, 21)
+        Me.Combo11.Size = New System.Drawing.Size(112, 21)
         '
         'Label73
         '
         Me.Label73.AutoSize = True
-        Me.Label73.Location = New System.Drawing.Point(6, 61)
+        Me.Label73.Location = New System.Drawing.Point(6, 58)
         Me.Label73.Name = "Label73"
         Me.Label73.Text = "Courtage"
         '
         'RCourtage
         '
         Me.RCourtage.DataType = GetType(Double)
-        Me.RCourtage.Location = New System.Drawing.Point(115, 58)
+        Me.RCourtage.Location = New System.Drawing.Point(122, 55)
         Me.RCourtage.Name = "RCourtage"
         Me.RCourtage.Size = New System.Drawing.Size(50, 20)
         '
         'Label74
         '
         Me.Label74.AutoSize = True
-        Me.Label74.Location = New System.Drawing.Point(168, 61)
+        Me.Label74.Location = New System.Drawing.Point(175, 58)
         Me.Label74.Name = "Label74"
         Me.Label74.Text = "%"
         '
         'Label75
         '
         Me.Label75.AutoSize = True
-        Me.Label75.Location = New System.Drawing.Point(6, 87)
+        Me.Label75.Location = New System.Drawing.Point(6, 83)
         Me.Label75.Name = "Label75"
         Me.Label75.Text = "sonstige Kosten"
         '
         'RKost
         '
         Me.RKost.DataType = GetType(Double)
-        Me.RKost.Location = New System.Drawing.Point(115, 84)
+        Me.RKost.Location = New System.Drawing.Point(122, 80)
         Me.RKost.Name = "RKost"
         Me.RKost.Size = New System.Drawing.Size(50, 20)
         '
         'Label76
         '
         Me.Label76.AutoSize = True
-        Me.Label76.Location = New System.Drawing.Point(168, 87)
+        Me.Label76.Location = New System.Drawing.Point(175, 83)
         Me.Label76.Name = "Label76"
         Me.Label76.Text = "€"
         '
@@ -1726,9 +1726,9 @@ Partial Class Form1
         '
         Me.Combo14.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Combo14.Items.AddRange(New Object() {"Zinsverteilung", "sofortiger Aufwand", "Verteilung"})
-        Me.Combo14.Location = New System.Drawing.Point(185, 84)
+        Me.Combo14.Location = New System.Drawing.Point(190, 80)
         Me.Combo14.Name = "Combo14"
-        Me.Combo14.Size = New System.Drawing.Size(115, 21)
+        Me.Combo14.Size = New System.Drawing.Size(112, 21)
         '
         'GroupBox15
         '
@@ -1740,22 +1740,22 @@ Partial Class Form1
         Me.GroupBox15.Controls.Add(Me.RadioButton16)
         Me.GroupBox15.Controls.Add(Me.RSVGesamtsumme)
         Me.GroupBox15.Controls.Add(Me.Label51)
-        Me.GroupBox15.Location = New System.Drawing.Point(292, 124)
+        Me.GroupBox15.Location = New System.Drawing.Point(292, 120)
         Me.GroupBox15.Name = "GroupBox15"
-        Me.GroupBox15.Size = New System.Drawing.Size(308, 100)
+        Me.GroupBox15.Size = New System.Drawing.Size(308, 104)
         Me.GroupBox15.Text = "Restschuldversicherung"
         '
         'Label15
         '
         Me.Label15.AutoSize = True
-        Me.Label15.Location = New System.Drawing.Point(185, 14)
+        Me.Label15.Location = New System.Drawing.Point(190, 14)
         Me.Label15.Name = "Label15"
         Me.Label15.Text = "Verteilung"
         '
         'RadioButton14
         '
         Me.RadioButton14.AutoSize = True
-        Me.RadioButton14.Location = New System.Drawing.Point(6, 33)
+        Me.RadioButton14.Location = New System.Drawing.Point(6, 31)
         Me.RadioButton14.Name = "RadioButton14"
         Me.RadioButton14.Text = "keine"
         '
@@ -1763,42 +1763,42 @@ Partial Class Form1
         '
         Me.Combo15.DropDownStyle = System.Windows.Forms.ComboBoxStyle.DropDownList
         Me.Combo15.Items.AddRange(New Object() {"Zinsverteilung", "sofortiger Aufwand", "Verteilung"})
-        Me.Combo15.Location = New System.Drawing.Point(185, 32)
+        Me.Combo15.Location = New System.Drawing.Point(190, 30)
         Me.Combo15.Name = "Combo15"
-        Me.Combo15.Size = New System.Drawing.Size(115, 21)
+        Me.Combo15.Size = New System.Drawing.Size(112, 21)
         '
         'RadioButton15
         '
         Me.RadioButton15.AutoSize = True
-        Me.RadioButton15.Location = New System.Drawing.Point(6, 57)
+        Me.RadioButton15.Location = New System.Drawing.Point(6, 55)
         Me.RadioButton15.Name = "RadioButton15"
         Me.RadioButton15.Text = "Monatsrate"
         '
         'RSVMonatsrate
         '
         Me.RSVMonatsrate.DataType = GetType(Double)
-        Me.RSVMonatsrate.Location = New System.Drawing.Point(110, 56)
+        Me.RSVMonatsrate.Location = New System.Drawing.Point(122, 54)
         Me.RSVMonatsrate.Name = "RSVMonatsrate"
         Me.RSVMonatsrate.Size = New System.Drawing.Size(60, 20)
         '
         'RadioButton16
         '
         Me.RadioButton16.AutoSize = True
-        Me.RadioButton16.Location = New System.Drawing.Point(6, 81)
+        Me.RadioButton16.Location = New System.Drawing.Point(6, 79)
         Me.RadioButton16.Name = "RadioButton16"
         Me.RadioButton16.Text = "Gesamtsumme"
         '
         'RSVGesamtsumme
         '
         Me.RSVGesamtsumme.DataType = GetType(Double)
-        Me.RSVGesamtsumme.Location = New System.Drawing.Point(110, 80)
+        Me.RSVGesamtsumme.Location = New System.Drawing.Point(122, 78)
         Me.RSVGesamtsumme.Name = "RSVGesamtsumme"
         Me.RSVGesamtsumme.Size = New System.Drawing.Size(60, 20)
         '
         'Label51
         '
         Me.Label51.AutoSize = True
-        Me.Label51.Location = New System.Drawing.Point(173, 83)
+        Me.Label51.Location = New System.Drawing.Point(185, 81)
         Me.Label51.Name = "Label51"
         Me.Label51.Text = "€"
         '
@@ -1871,7 +1871,7 @@ Partial Class Form1
         Me.fgRKredit(0, 1) = "Datum"
         Me.fgRKredit(0, 2) = "Rate"
         Me.fgRKredit(0, 3) = "Zahlungsabstand"
-        Me.fgRKredit(0, 4) = "Anzahl"
+        Me.fgRKredit(0, 4) = "Anz."
         Me.fgRKredit(0, 5) = "letzte Rate"
         '
         'GroupBox21
