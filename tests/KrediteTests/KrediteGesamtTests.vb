@@ -65,23 +65,14 @@ Public Class KrediteGesamtTests
     <Fact>
     Public Sub No_AtTheExpiryCheck_EndsTheProgram()
         Dim p = Ui.Launch("KrediteGesamt.exe")
-        Dim box = Ui.Xdo("search --sync --name ""Update pr""")
-        Assert.NotNull(box)
-        Ui.Xdo("key --window " & box & " Tab")
-        Ui.Xdo("key --window " & box & " Return")
-        Assert.True(p.WaitForExit(15000))
+        Assert.True(Ui.Click("^No$", Function() p.WaitForExit(500)))
     End Sub
 
     <Fact>
     Public Sub Beenden_EndsTheProgram()
         Dim p = Ui.Launch("KrediteGesamt.exe")
-        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""Update pr""") & " Return")
-        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""^KrediteGesamt$""") & " Return")
-        Dim menu = Ui.Xdo("search --sync --name ""^Kredit - Rechner""")
-        Assert.NotNull(menu)
-        Assert.False(p.HasExited)
-        Ui.Xdo("mousemove --window " & menu & " 90 12 click 1")
-        Ui.Xdo("mousemove --window " & menu & " 100 36 click 1")
-        Assert.True(p.WaitForExit(15000))
+        Assert.True(Ui.PassExpiryCheck("^Kredit - Rechner"))
+        ' The menu "Beenden", then its item.
+        Assert.True(Ui.Click("^Kredit - Rechner", Function() Ui.Click("^Kredit - Rechner", Function() p.WaitForExit(500), 100, 36, 1), 90, 12))
     End Sub
 End Class

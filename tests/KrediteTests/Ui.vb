@@ -96,6 +96,30 @@ Public Module Ui
         Return p
     End Function
 
+    ''' <summary>
+    ''' In a program started by Launch: clicks at x, y in the visible window whose name matches
+    ''' (Mono gives each control a window named by its text) until done; under load a click can
+    ''' come before the window takes it.
+    ''' </summary>
+    Public Function Click(name As String, done As Func(Of Boolean), Optional x As Integer = 4, Optional y As Integer = 4, Optional tries As Integer = 30) As Boolean
+        For i = 1 To tries
+            Dim w = Xdo("search --onlyvisible --name """ & name & """")
+            If w IsNot Nothing Then Xdo("mousemove --window " & w & " " & x & " " & y & " click 1")
+            If done() Then Return True
+        Next
+        Return False
+    End Function
+
+    ''' <summary>Whether a window whose name matches is visible.</summary>
+    Public Function Shown(name As String) As Boolean
+        Return Xdo("search --onlyvisible --name """ & name & """") IsNot Nothing
+    End Function
+
+    ''' <summary>Answers a launched program's expiry check Yes and the error box that follows OK.</summary>
+    Public Function PassExpiryCheck(mainWindow As String) As Boolean
+        Return Click("^Yes$", Function() Shown("^OK$")) AndAlso Click("^OK$", Function() Shown(mainWindow))
+    End Function
+
     ''' <summary>Runs xdotool and gives its first line of output.</summary>
     Public Function Xdo(args As String) As String
         Thread.Sleep(300)
