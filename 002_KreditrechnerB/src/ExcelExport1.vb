@@ -45,9 +45,8 @@ Module ExcelExport1
 		End With
 
 		book.Save(Speicherort & ".xls")
-		Process.Start(Speicherort & ".xls")
-
 		fg.Rows.Fixed = 1
+		Process.Start(Speicherort & ".xls")
 
 	End Sub
 End Module

@@ -85,13 +85,13 @@ Public Class FlexPdfCreator
                 Try
                     Fehler = False
                     pdf.Save(Speicherort & ".pdf")
-                    Process.Start(Speicherort & ".pdf")
                 Catch ex As Exception
                     Fehler = True
                     i += 1
                     Speicherort = Excel_Speicherort & "_" & i
                 End Try
             Loop While Fehler
+            Process.Start(Speicherort & ".pdf")
 
         Catch
             MsgBox("Es ist bereits eine Datei mit gleichem Namen geöffnet !")

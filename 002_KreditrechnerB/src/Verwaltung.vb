@@ -55,8 +55,11 @@ Public Class Verwaltung
 
 
     Private Sub EDaten()
-        ' Clear drops the old values before every slot is rewritten.
+        ' Clear drops the old values before every slot is rewritten; rows 23 and 24 (003's headline
+        ' flag and view level), which this form does not show, are carried over.
+        Dim kz23 As Object = fgVW(23, 1), kz24 As Object = fgVW(24, 1)
         fgVW.Clear()
+        fgVW(23, 1) = kz23 : fgVW(24, 1) = kz24
         fgVW(1, 1) = ComboV1.SelectedIndex : Dim kz1 As Object = fgVW(1, 1)
         fgVW(2, 1) = F1.Value
         fgVW(3, 1) = F2.Value
@@ -70,11 +73,11 @@ Public Class Verwaltung
         fgVW(11, 1) = F10.Value
 
         fgVW(12, 1) = ComboV2.SelectedIndex
-        If Check1.Checked = True Then fgVW(13, 1) = 1 : Else : fgVW(13, 1) = ""
-        If Check2.Checked = True Then fgVW(14, 1) = 1 : Else : fgVW(14, 1) = ""
-        If Check3.Checked = True Then fgVW(15, 1) = 1 : Else : fgVW(15, 1) = ""
+        If Check1.Checked = True Then fgVW(13, 1) = 1 Else fgVW(13, 1) = ""
+        If Check2.Checked = True Then fgVW(14, 1) = 1 Else fgVW(14, 1) = ""
+        If Check3.Checked = True Then fgVW(15, 1) = 1 Else fgVW(15, 1) = ""
         fgVW(16, 1) = F11.Value
-        If Check4.Checked = True Then fgVW(17, 1) = 1 : Else : fgVW(17, 1) = ""
+        If Check4.Checked = True Then fgVW(17, 1) = 1 Else fgVW(17, 1) = ""
         fgVW(18, 1) = F12.Value
         fgVW(19, 1) = F13.Value
 
@@ -89,7 +92,7 @@ Public Class Verwaltung
         End If
         fgVW(22, 1) = F15.Value
 
-        fgVW.SaveGrid(dateiVerwaltung, C1.Win.C1FlexGrid.FileFormatEnum.Excel, C1.Win.C1FlexGrid.FileFlags.AsDisplayed)
+        fgVW.SaveGrid(dateiVerwaltung, C1.Win.C1FlexGrid.FileFormatEnum.Binary, C1.Win.C1FlexGrid.FileFlags.AsDisplayed)
 
     End Sub
 

@@ -18,6 +18,7 @@ Partial Public Class Form1
             ' pdf_Überschrift runs.
             pdf_Tabelle = 1
             pdf_Überschrift()
+            Druckformatierung_pdf()
             Try
                 ' Only when Tableauart is 0 is anything exported. For any other value the handler
                 ' ends without output or message.
@@ -205,6 +206,7 @@ Partial Public Class Form1
             TTs.BackColor = Color.Empty
             pdf_Tabelle = 2
             pdf_Überschrift()
+            Druckformatierung_pdf()
             Try
                 ' The selection is collapsed to the cell at row 0, column 0 before the export.
                 fgErgebnisKurz.Select(0, 0, 0, 0)
@@ -379,12 +381,12 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub Ergebnis_Nacheinstellung()
         If BerechnenAktion = 2 And Combo9.SelectedIndex < 2 Then
-            ' In the first case rows 17 to 24 are hidden again, otherwise rows 10 to 24.
-            For i = 17 To 24
+            ' As in ergebniskurz, rows 18 to 24 are hidden again in the first case, otherwise 11 to 24.
+            For i = 18 To 24
                 fgErgebnisKurz.Rows(i).Height = 0
             Next i
         Else
-            For i = 10 To 24
+            For i = 11 To 24
                 fgErgebnisKurz.Rows(i).Height = 0
             Next i
         End If

@@ -315,8 +315,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub HilfeToolStripMenuItem_Click_1(sender As System.Object, e As System.EventArgs) Handles HilfeToolStripMenuItem.Click
-        ' Simulates an F1 press so the form's own F1 help handling runs. True waits until the key
-        ' is processed.
-        My.Computer.Keyboard.SendKeys("{F1}", True)
+        ' Raises the form's help request as an F1 press does, so HelpProvider1 shows the help
+        ' (under Mono, sending the key "{F1}" types a "p" into the focused field).
+        OnHelpRequested(New HelpEventArgs(MousePosition))
     End Sub
 End Class

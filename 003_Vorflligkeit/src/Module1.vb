@@ -42,13 +42,13 @@ Module Module1
             ' An empty cell reads as "" through CStr, so these defaults apply only to cells that
             ' are still unset. They remain in effect when the load below throws.
             If CStr(fgVW(1, 1)) = "" Then
-                fgVW(1, 1) = 3
+                fgVW(1, 1) = "3"
             End If
             If CStr(fgVW(20, 1)) = "" Then
-                fgVW(20, 1) = 3
+                fgVW(20, 1) = "3"
             End If
             If CStr(fgVW(21, 1)) = "" Then
-                fgVW(21, 1) = 10
+                fgVW(21, 1) = "10"
             End If
             If CStr(fgVW(22, 1)) = "" Then
                 fgVW(22, 1) = 0
@@ -174,7 +174,7 @@ Module Module1
             fgVW(8, 1) = ""
             fgVW(9, 1) = ""
             fgVW(11, 1) = ""
-            fgVW(14, 1) = 1
+            fgVW(14, 1) = "1"
         End Try
     End Sub
 

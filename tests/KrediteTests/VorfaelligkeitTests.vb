@@ -480,4 +480,396 @@ Public Class VorfaelligkeitTests
 
 #End Region
 
+#Region "Files, print, export, settings and menus"
+
+    ''' <summary>A file of the program's data folder, deleted first.</summary>
+    Private Shared Function Neu(name As String) As String
+        Dim pfad = IO.Path.Combine(Module1.appdatapath, name)
+        IO.File.Delete(pfad)
+        Return pfad
+    End Function
+
+    ''' <summary>Every control (and child) of c.</summary>
+    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) Alle(x).Prepend(x))
+    End Function
+
+    ''' <summary>Answers the next file dialog as a user does: types the path and clicks Save or Open.</summary>
+    Private Shared Sub Dateidialog(pfad As String)
+        Ui.OnDialog = Sub(d)
+                          Dim feld = d.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                          If feld Is Nothing Then Return
+                          feld.Text = pfad
+                          d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                      End Sub
+    End Sub
+
+    ''' <summary>Runs work with the settings file as it was, and puts that file and the settings back.</summary>
+    Private Shared Sub MitEinstellungen(work As Action)
+        Dim alt = If(IO.File.Exists(Module1.dateiVerwaltung), IO.File.ReadAllBytes(Module1.dateiVerwaltung), Nothing)
+        Try
+            work()
+        Finally
+            If alt Is Nothing Then IO.File.Delete(Module1.dateiVerwaltung) Else IO.File.WriteAllBytes(Module1.dateiVerwaltung, alt)
+            Module1.fgVW.Clear()
+            Module1.Verwaltungladen()
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Datei_SaveAsNewOpenSave_AndClosingAsksToSave()
+        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "vf-datei.PKR")
+        Ui.Run(Sub()
+                   Kredit()
+                   F.Bezeichnung.Text = "Wohnung Köln"
+                   F.QE.Text = "Notiz: Bank Müller" & vbLf & "Zeile 2"
+                   Dateidialog(pfad)
+                   F.SpeichernUnterToolStripMenuItem1.PerformClick()
+                   Assert.EndsWith(pfad, F.Text)
+                   F.NeuToolStripMenuItem.PerformClick()
+                   Assert.Equal({"", "", 0.0}, {F.Bezeichnung.Text, F.QE.Text, CDbl(F.zins.Value)})
+                   Dateidialog(pfad)
+                   F.ÖffnenToolStripMenuItem.PerformClick()
+                   Assert.Equal({"Wohnung Köln", "Notiz: Bank Müller" & vbLf & "Zeile 2", "6"}, {F.Bezeichnung.Text, F.QE.Text, F.zins.Text})
+                   Ui.OnDialog = Nothing
+                   F.zins.Value = 7
+                   F.ToolStripButtonSpeichern.PerformClick()
+                   F.RadioButton2.PerformClick()
+                   F.Close()
+                   Assert.StartsWith("Nicht gespeicherte Daten gehen beim Beenden", Ui.Seen.Single())
+                   Assert.True(F.Visible)
+               End Sub, "Cancel")
+        Assert.Contains("<Cell Col=""2"">7</Cell>", IO.File.ReadAllText(pfad))
+        Dim offen As FormClosingEventHandler = Sub(s, e) e.Cancel = True
+        Ui.Run(Sub()
+                   F.Rate.Value = 900
+                   AddHandler F.FormClosing, offen
+                   F.Close()
+                   RemoveHandler F.FormClosing, offen
+               End Sub, "Yes")
+        Assert.Contains("<Cell Col=""2"">900</Cell>", IO.File.ReadAllText(pfad))
+        IO.File.Delete(pfad)
+    End Sub
+
+    <Fact>
+    Public Sub Drucken_TableAndResult_PreviewAndDirect_WithHeaderAndFooter()
+        Ui.Run(Sub()
+                   Fest()
+                   F.Bezeichnung.Text = "Haus"
+                   Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
+                   Dim gedruckt As New List(Of String), dialoge As New List(Of String), direkt = False
+                   For Each gr In {G("fg"), G("fgErgebnisKurz")}
+                       AddHandler gr.PrintParameters.PrintDocument.PrintPage, Sub(s, e) If direkt Then gedruckt.Add(gr.Name & If(e.PageBounds.Width > e.PageBounds.Height, " quer", " hoch"))
+                       AddHandler gr.PrintParameters.PrintDocument.EndPrint, Sub(s, e) direkt = False
+                   Next
+                   Ui.OnDialog = Sub(d)
+                                     Dim v = TryCast(d, PrintPreviewDialog)
+                                     dialoge.Add(If(v Is Nothing, "Seite einrichten", "Vorschau " & If(v.Document Is G("fg").PrintParameters.PrintDocument, "fg", "fgErgebnisKurz")))
+                                     direkt = v Is Nothing
+                                     If v IsNot Nothing Then d.Close() Else Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                 End Sub
+                   F.p.PerformButtonClick()
+                   Assert.Equal(vbLf & "Festdarlehen Haus", Module1.Kopfzeile)
+                   Assert.EndsWith(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d") & vbTab & vbTab & "Seite {0} / {1}", Module1.Fußzeile)
+                   F.TabelleDirektdruckToolStripMenuItem.PerformClick()
+                   F.ErgebnisVorschauToolStripMenuItem.PerformClick()
+                   F.ERgebnisDirektdruckToolStripMenuItem.PerformClick()
+                   F.DruckenToolStripMenuItem1.PerformClick()
+                   Assert.Equal({"Vorschau fg", "Seite einrichten", "Vorschau fgErgebnisKurz", "Seite einrichten", "Seite einrichten"}, dialoge)
+                   Assert.Equal({"fg quer", "fgErgebnisKurz hoch", "fgErgebnisKurz hoch"}, gedruckt)
+                   Assert.Empty(Ui.Seen)
+                   Assert.NotEqual(Module1.fehlertext, F.TTs.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Pdf_TableAndResult_OneFileWithAPageFor40Rows()
+        Dim pdf = Neu("Kredite.pdf")
+        Ui.Run(Sub()
+                   Kredit()
+                   F.Bezeichnung.Text = "Haus"
+                   Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
+                   F.Export.PerformButtonClick()
+                   ' the PDF is written once; opening it fails here and the code's Catch says so
+                   Assert.Equal({"Es ist bereits eine Datei mit gleichem Namen geöffnet !"}, Ui.Seen)
+                   Assert.False(IO.File.Exists(Neu("Kredite_1.pdf")))
+                   Assert.Equal(vbLf & "Annuitätendarlehen Haus", Module1.Kopfzeile)
+                   Assert.EndsWith(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d"), Module1.Fußzeile)
+                   Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                   ' a page for every 40 rows, in landscape
+                   Assert.Equal(CInt(Math.Ceiling((G("fg").Rows.Count - 1) / 40)), doc.PageCount)
+                   Assert.True(doc.Pages(0).Width > doc.Pages(0).Height)
+                   F.ErgebnisToolStripMenuItem.PerformClick()
+                   doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                   Assert.Equal(1, doc.PageCount)
+                   Assert.True(doc.Pages(0).Width < doc.Pages(0).Height)
+               End Sub)
+        IO.File.Delete(pdf)
+    End Sub
+
+    <Fact>
+    Public Sub Excel_TableAndResult_WithHeaderFooterAndFrozenRow()
+        Dim xls = Neu("Kredite.xls")
+        Dim blatt = Function()
+                        Using s = IO.File.OpenRead(xls)
+                            Return New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
+                        End Using
+                    End Function
+        Ui.Run(Sub()
+                   Fest()
+                   F.Bezeichnung.Text = "Haus"
+                   Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
+                   F.ToolStripExcel.PerformButtonClick()
+                   Assert.StartsWith("Fehler: ", Ui.Seen.Single())
+                   ' the table keeps its header row after the export
+                   Assert.Equal(1, G("fg").Rows.Fixed)
+                   Dim sh = blatt()
+                   Assert.Equal("Datum", sh.GetRow(0).GetCell(1).StringCellValue)
+                   Assert.True(sh.PrintSetup.Landscape)
+                   Assert.Equal(1, CInt(sh.PaneInformation.HorizontalSplitTopRow))
+                   Assert.EndsWith("Festdarlehen Haus", sh.Header.Left)
+                   Assert.StartsWith("Seite: &P/&N", sh.Footer.Right)
+                   F.ErgebnisToolStripMenuItem1.PerformClick()
+                   sh = blatt()
+                   Assert.False(sh.PrintSetup.Landscape)
+                   Assert.Equal("Darlehensbetrag", sh.GetRow(1).GetCell(0).StringCellValue)
+               End Sub)
+        IO.File.Delete(xls)
+    End Sub
+
+    <Fact>
+    Public Sub Einstellungen_SavedAndReloaded_AndTheViewLevelsShowTheirFields()
+        Ui.Run(Sub() MitEinstellungen(Sub()
+                                          F.EasyStandardToolStripMenuItem.PerformClick()
+                                          Assert.False(F.Combo3.Visible Or F.Tilgungsdatum.Visible Or F.Zinsdatum.Visible)
+                                          Ui.OnDialog = Sub(d)
+                                                            Dim v = DirectCast(d, Verwaltung)
+                                                            v.F1.Value = "Kanzlei Schmidt"
+                                                            v.Check3.Checked = True
+                                                            v.ToolStripButtonSpeichern.PerformClick()
+                                                        End Sub
+                                          F.ToolStripButton1.PerformClick()
+                                          ' as after a restart
+                                          Module1.fgVW.Clear()
+                                          Module1.Verwaltungladen()
+                                          Assert.Equal({"Kanzlei Schmidt", "1", "2"}, {Module1.fgVW(2, 1), Module1.fgVW(15, 1), Module1.fgVW(24, 1)})
+                                          Assert.False(F.Combo3.Visible)
+                                          F.ToolStripButton2.PerformButtonClick()
+                                          Assert.Equal("Verrechnung", F.Label8.Text)
+                                          Assert.True(F.Combo3.Visible And F.Tilgungsdatum.Visible)
+                                          Assert.False(F.Combo4.Visible Or F.Zinsdatum.Visible)
+                                          F.ProfessionellToolStripMenuItem.PerformClick()
+                                          Assert.True(F.Combo4.Visible And F.Zinsdatum.Visible)
+                                          Assert.Equal("0", CStr(Module1.fgVW(24, 1)))
+                                          F.EasyMaximalToolStripMenuItem.PerformClick()
+                                          Module1.fgVW.Clear()
+                                          Module1.Verwaltungladen()
+                                          Assert.Equal("1", CStr(Module1.fgVW(24, 1)))
+                                      End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Einstellungen_WithoutAFile_TheWindowShowsTheDefaults()
+        Ui.Run(Sub() MitEinstellungen(Sub()
+                                          IO.File.Delete(Module1.dateiVerwaltung)
+                                          Module1.fgVW.Clear()
+                                          Module1.Verwaltungladen()
+                                          Dim gezeigt = ""
+                                          Ui.OnDialog = Sub(d)
+                                                            Dim v = DirectCast(d, Verwaltung)
+                                                            gezeigt = v.ComboV1.Text & "|" & v.ComboV3.Text & "|" & v.F14.Text & "|" & v.Check2.Checked
+                                                            v.Close()
+                                                        End Sub
+                                          F.VerwaltungToolStripMenuItem.PerformClick()
+                                          Assert.Equal("PAngV 2000|PAngV 2000|10|True", gezeigt)
+                                      End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Extras_And_Hilfe_GoToTheirWindowOrProcessStart()
+        Ui.Run(Sub()
+                   Dim kalender As Form3a = Nothing, hilfe = 0
+                   Ui.OnDialog = Sub(d)
+                                     kalender = DirectCast(d, Form3a)
+                                     d.Close()
+                                 End Sub
+                   F.KalenderToolStripMenuItem.PerformClick()
+                   Assert.Equal(New Drawing.Size(3, 3), kalender.MonthCalendar1.CalendarDimensions)
+                   F.TaschenrechnerToolStripMenuItem.PerformClick()
+                   F.ImpressumToolStripMenuItem.PerformClick()
+                   F.NutzungsbestimmungenToolStripMenuItem.PerformClick()
+                   F.ToolStripMenuItem3.PerformClick()
+                   Assert.Equal("Der Windows-Taschnrechner wurde nicht gefunden", Ui.Seen(0))
+                   Assert.Equal(2, Ui.Seen.Skip(1).Count(Function(s) s.StartsWith("Fehler: ")))
+                   F.TabC.SelectedIndex = 6
+                   F.Button1.PerformClick()
+                   F.Button4.PerformClick()
+                   Assert.Equal(3, Ui.Seen.Count)
+                   Assert.Same(Cursors.Default, F.Cursor)
+                   AddHandler F.HelpRequested, Sub(s, e) hilfe += 1
+                   F.HilfeToolStripMenuItem.PerformClick()
+                   Assert.Equal(1, hilfe)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Bearbeiten_UndoCopyPasteCut_ActOnTheFocusedField()
+        Ui.Run(Sub()
+                   F.NeuToolStripMenuItem.PerformClick()
+                   ' as a user's click into the field gives the window the keyboard
+                   Ui.Xdo("windowfocus " & F.Handle.ToInt64())
+                   Ui.Wait(300)
+                   F.Bezeichnung.Focus()
+                   F.Bezeichnung.Text = "Haus"
+                   F.RückgängigToolStripMenuItem.PerformClick()
+                   Ui.Wait(300)
+                   Assert.Equal("Hau", F.Bezeichnung.Text)
+                   F.KopierenToolStripMenuItem.PerformClick()
+                   Ui.Wait(300)
+                   F.Bezeichnung.Text = "Wohnung"
+                   F.EinfügenToolStripMenuItem.PerformClick()
+                   Ui.Wait(300)
+                   Assert.Equal("Hau", F.Bezeichnung.Text)
+                   F.AusschneidenToolStripMenuItem.PerformClick()
+                   Ui.Wait(300)
+                   Assert.Equal("", F.Bezeichnung.Text)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Beenden_EndsTheProgram()
+        Dim p = Ui.Launch("Vorfälligkeit.exe")
+        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""Update pr""") & " Return")
+        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""^Vorf.*lligkeit$""") & " Return")
+        Dim fenster = Ui.Xdo("search --sync --name ""^Kredite - Vorf""")
+        Assert.False(p.HasExited)
+        Ui.Xdo("mousemove --window " & fenster & " 37 15 click 1")
+        Ui.Xdo("mousemove --window " & fenster & " 80 163 click 1")
+        Assert.True(p.WaitForExit(15000))
+    End Sub
+
+#End Region
+
+#Region "Rules of files, output and settings"
+
+    ''' <summary>What a user entered on the tabs: every box, choice, table cell and the notes.</summary>
+    Private Shared Function Eingaben() As List(Of String)
+        Dim e As New List(Of String)
+        For Each c In Alle(F.TabC)
+            Dim g = TryCast(c, C1FlexGrid)
+            If g IsNot Nothing Then
+                For r = 1 To g.Rows.Count - 1
+                    For k = 1 To g.Cols.Count - 1
+                        e.Add(g.Name & r & "," & k & "=" & CStr(g(r, k)))
+                    Next
+                Next
+            ElseIf TypeOf c Is ComboBox Then
+                e.Add(c.Name & "=" & DirectCast(c, ComboBox).SelectedIndex)
+            ElseIf TypeOf c Is RadioButton OrElse TypeOf c Is CheckBox Then
+                e.Add(c.Name & "=" & CStr(CallByName(c, "Checked", CallType.Get)))
+            ElseIf TypeOf c Is TextBoxBase Then
+                e.Add(c.Name & "=" & c.Text)
+            End If
+        Next
+        Return e
+    End Function
+
+    <Fact>
+    Public Sub Datei_EveryInputComesBackAfterOpen()
+        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "vf-alles.PKR")
+        Ui.Run(Sub()
+                   Fest()
+                   F.combo1.SelectedIndex = 1
+                   F.Disagio.Value = 2.5
+                   F.CheckBox1.Checked = True
+                   F.RadioButton2.Checked = True
+                   F.Rate.Value = 1234.5
+                   F.RSchuld.Value = 100
+                   F.Zinsbindung.Value = 24
+                   F.Combo2.SelectedIndex = 1 : F.Combo3.SelectedIndex = 2 : F.Combo4.SelectedIndex = 3 : F.combo5.SelectedIndex = 1
+                   F.Combo8.SelectedIndex = 2 : F.Combo9.SelectedIndex = 2 : F.combo10.SelectedIndex = 1
+                   F.Zinsdatum.Value = "15.03.2021"
+                   F.Bezeichnung.Text = "Wohnung Köln"
+                   F.RZins.Value = 0.5 : F.BebGeb.Value = 100 : F.VerwKost.Value = 10 : F.KProz.Value = 80
+                   F.check1.Checked = False
+                   F.QE.Text = "Notiz" & vbLf & "Ärger"
+                   G("fgzins")(1, 1) = "01.01.2021" : G("fgzins")(1, 2) = "4"
+                   Dim st = G("fgstilg") : st(1, 1) = "01.06.2020" : st(1, 2) = "5000" : st(1, 3) = "Einmalig" : st(1, 4) = "1" : st(1, 5) = True
+                   Dim ge = G("fggebühr") : ge(2, 1) = "01.02.2020" : ge(2, 2) = "Konto" : ge(2, 3) = "5" : ge(2, 4) = "3 vierteljährlich" : ge(2, 5) = True
+                   Dim ra = G("fgrate") : ra(1, 1) = "01.07.2020" : ra(1, 2) = "1000" : ra(1, 3) = "1 monatlich" : ra(1, 4) = True
+                   G("fgAusz")(1, 1) = "01.01.2020" : G("fgAusz")(1, 2) = "60000"
+                   G("fgSteu")(1, 1) = "2020" : G("fgSteu")(1, 2) = "30"
+                   For i = 1 To 12 : G("fgWZins")(i, 2) = CStr(i / 4) : Next
+                   Dim vorher = Eingaben()
+                   Dateidialog(pfad)
+                   F.SpeichernUnterToolStripMenuItem1.PerformClick()
+                   F.NeuToolStripMenuItem.PerformClick()
+                   Assert.NotEqual(vorher, Eingaben())
+                   Dateidialog(pfad)
+                   F.ÖffnenToolStripMenuItem.PerformClick()
+                   Assert.Equal(vorher, Eingaben())
+               End Sub)
+        IO.File.Delete(pfad)
+    End Sub
+
+    <Fact>
+    Public Sub Überschrift_WhenSettingsRow23IsOne_EachOutputAsksForIt()
+        Dim xls = Neu("Kredite.xls")
+        Ui.Run(Sub()
+                   Fest()
+                   Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
+                   Module1.fgVW(23, 1) = "1"
+                   Dim gefragt = 0
+                   Ui.OnDialog = Sub(d)
+                                     If TypeOf d Is PrintPreviewDialog Then d.Close() : Return
+                                     gefragt += 1
+                                     DirectCast(d, ÜbSchrift).Plus_Headline.Text = "Angebot Bank A"
+                                     DirectCast(d, ÜbSchrift).OK_Button.PerformClick()
+                                 End Sub
+                   Try
+                       F.TabelleToolStripMenuItem1.PerformClick()
+                       Using s = IO.File.OpenRead(xls)
+                           Assert.Contains("Angebot Bank A", New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0).Header.Left)
+                       End Using
+                       F.TabelleVorschauToolStripMenuItem.PerformClick()
+                       Assert.Equal("Angebot Bank A" & vbLf & "Festdarlehen ", Module1.Kopfzeile)
+                       F.TabelleToolStripMenuItem.PerformClick()
+                       Assert.Equal("Angebot Bank A" & vbLf & "Festdarlehen ", Module1.Kopfzeile)
+                       Assert.Equal(3, gefragt)
+                   Finally
+                       Module1.fgVW(23, 1) = Nothing
+                   End Try
+               End Sub)
+        IO.File.Delete(xls)
+        IO.File.Delete(Neu("Kredite.pdf"))
+    End Sub
+
+    <Fact>
+    Public Sub Ergebnis_AfterPrinting_ThePresentValueStaysShown()
+        Ui.Run(Sub()
+                   Fest()
+                   Rechne("rb5", Sub(b) b.Diszins.Value = 10)
+                   Ui.OnDialog = Sub(d) d.Close()
+                   F.ErgebnisVorschauToolStripMenuItem.PerformClick()
+                   Dim k = G("fgErgebnisKurz")
+                   Assert.Equal({20, 0, 0}, {k.Rows(10).Height, k.Rows(11).Height, k.Rows(19).Height})
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Pdf_FromTheMenu_AfterExcel_HasThePdfFooter()
+        Ui.Run(Sub()
+                   Fest()
+                   Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
+                   F.ToolStripExcel.PerformButtonClick()
+                   F.TabelleToolStripMenuItem.PerformClick()
+                   Assert.Equal(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d"), Module1.Fußzeile.Substring(Module1.Fußzeile.IndexOf(vbLf & "©")))
+                   Assert.DoesNotContain("&", Module1.Fußzeile)
+               End Sub)
+        IO.File.Delete(Neu("Kredite.xls"))
+        IO.File.Delete(Neu("Kredite.pdf"))
+    End Sub
+
+#End Region
+
 End Class
