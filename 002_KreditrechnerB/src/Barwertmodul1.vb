@@ -178,6 +178,8 @@ Module Barwertmodul1
             ZinstagePANGV(fg(i, 1), fg(fg.Rows.Count - 1, 1), z)
             datumend = CDate(fg(i, 1))
             datsta = Trim(datumend.Day & "." & datumend.Month & "." & datumstart.Year)
+            ' 29.2 in a non-leap start year becomes 28.2, as in VendwertPAngVAlt.
+            If Not IsDate(datsta) Then datsta = "28.2." & datumstart.Year
             datumend = CDate(datsta)
             ZinstagePANGV(datumend, datumstart, Zins)
             Zins = (Zins - Fix(Zins / 360) * 360)

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Dialog that writes its result to DruckenAktion: 1 repayment plan, 2 its preview, 3 effective
+''' Dialog that writes its result to DruckenAktion: 2 repayment plan, 1 its preview, 3 effective
 ''' rate derivation, 4 present value derivation, 0 cancel.
 ''' </summary>
 Public Class Drucken_Button
@@ -25,9 +25,9 @@ Public Class Drucken_Button
     ''' </summary>
     Private Sub Aktion()
         If rb1.Checked Then
-            DruckenAktion = 1 ' Tilgungsplan
+            DruckenAktion = 2 ' Tilgungsplan
         ElseIf rb2.Checked Then
-            DruckenAktion = 2 ' Vorschau Tilgungsplan
+            DruckenAktion = 1 ' Vorschau Tilgungsplan
         ElseIf rb3.Checked Then
             DruckenAktion = 3 ' Effektivzinssatzherleitung
         ElseIf rb4.Checked Then

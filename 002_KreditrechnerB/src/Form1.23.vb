@@ -10,6 +10,8 @@ Partial Public Class Form1
     ''' chosen by Tableauart and Combo6 or Combo7 to Excel_Speicherort.
     ''' </summary>
     Private Sub EXC()
+        ' The print headers take Kopfzeile again once the Excel codes are written.
+        Dim Druckkopf As String = Kopfzeile
         Try
             Dim vztext As String
             vztext = Dateiname
@@ -79,6 +81,8 @@ Partial Public Class Form1
         Catch ex As Exception
             ' Errors here go to a message box, not to the status label.
             MsgBox("Fehler: " & ex.Message)
+        Finally
+            Kopfzeile = Druckkopf
         End Try
     End Sub
 

@@ -123,7 +123,8 @@ Partial Public Class Form1
         End Sub
 
     Private Sub DruckenToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DruckenToolStripMenuItem1.Click
-
+        ' The menu prints the plan shown, as the dialog's "Tilgungsplan" does.
+        DruckenAktion = 2
         drucken()
 
     End Sub
@@ -444,7 +445,7 @@ Partial Public Class Form1
             ' value outside 0 to 4 no method runs and barwert stays 0.
             Select Case fgVW(20, 1)
                 Case 0
-                    BarwertPangVAlt(fgeffzins, fgVW(21, 1), "", 1, barwert, fgBarwerttableau)
+                    BarwertPangVAlt(fgeffzins, fgVW(21, 1), "", 1, 0, barwert, fgBarwerttableau)
 
                 Case 1
                     BarwertAIDBBAR(fgeffzins, fgVW(21, 1), "", 1, barwert, fgBarwerttableau)
@@ -642,9 +643,9 @@ Partial Public Class Form1
     End Sub
 
     Private Sub HilfeToolStripMenuItem_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles HilfeToolStripMenuItem.Click
-        ' The F1 keystroke goes to the focused control, so help opens as if F1 were pressed there.
-        ' True waits until the key is processed.
-        My.Computer.Keyboard.SendKeys("{F1}", True)
+        ' Raises the form's help request as an F1 press does, so HelpProvider1 shows the help
+        ' (under Mono, sending the key "{F1}" types a "p" into the focused field).
+        OnHelpRequested(New HelpEventArgs(MousePosition))
 
     End Sub
 

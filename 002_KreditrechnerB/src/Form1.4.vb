@@ -81,7 +81,7 @@ Partial Public Class Form1
 
                         ' A row with an empty column 2 leaves its child unchecked.
                         If EG.Item(p, 2) <> Nothing Then
-                            If EG.Item(p, j) = "1" Then
+                            If EG.Item(p, 2) = "1" Then
                                 Tree.Nodes(i).Nodes(j).Checked = True
                             Else
                                 Tree.Nodes(i).Nodes(j).Checked = False

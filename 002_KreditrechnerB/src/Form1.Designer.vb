@@ -2181,6 +2181,7 @@ Partial Class Form1
         Me.Controls.Add(Me.ToolStrip1)
         Me.Controls.Add(Me.MenuStrip1)
         Me.MainMenuStrip = Me.MenuStrip1
+        Me.HelpProvider1.SetShowHelp(Me, True)
         Me.Name = "Form1"
         Me.Text = "Allround - Kreditrechner"
         Me.ResumeLayout(False)

@@ -61,6 +61,95 @@ Partial Public Class KreditrechnerBTests
         Return CStr(f.fgErgebnisKurz(row, 2))
     End Function
 
+    ''' <summary>Every control (and child) of c.</summary>
+    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) Alle(x).Prepend(x))
+    End Function
+
+    ''' <summary>Answers the file dialogs as a user does: types the path and clicks Save or Open.</summary>
+    Private Shared Sub Datei(pfad As String)
+        Ui.OnDialog = Sub(d)
+                          Dim feld = d.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                          If feld Is Nothing Then Return
+                          feld.Text = pfad
+                          d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                      End Sub
+    End Sub
+
+    ''' <summary>What a user entered on a component's tabs: every box, choice, check and table cell.</summary>
+    Private Shared Function Eingaben(tab As Control) As List(Of String)
+        Dim e As New List(Of String)
+        For Each c In Alle(tab)
+            Dim g = TryCast(c, C1.Win.C1FlexGrid.C1FlexGrid)
+            If g IsNot Nothing Then
+                For r = 1 To 49
+                    For k = 1 To g.Cols.Count - 1 : e.Add(g.Name & r & "," & k & "=" & CStr(g(r, k))) : Next
+                Next
+            ElseIf TypeOf c Is ComboBox Then
+                e.Add(c.Name & "=" & DirectCast(c, ComboBox).SelectedIndex)
+            ElseIf TypeOf c Is RadioButton OrElse TypeOf c Is CheckBox Then
+                e.Add(c.Name & "=" & CStr(CallByName(c, "Checked", CallType.Get)))
+            ElseIf TypeOf c Is C1.Win.C1Input.C1TextBox Then
+                e.Add(c.Name & "=" & c.Text)
+            End If
+        Next
+        Return e
+    End Function
+
+    ''' <summary>Gives every input on a component's tabs a value other than the one Neu sets.</summary>
+    Private Shared Sub Ausfüllen(tab As Control)
+        For Each c In Alle(tab)
+            If TypeOf c Is RadioButton Then DirectCast(c, RadioButton).Checked = True
+            Dim cb = TryCast(c, ComboBox)
+            If cb IsNot Nothing Then cb.SelectedIndex = cb.Items.Count - 1
+        Next
+        For Each c In Alle(tab)
+            Dim g = TryCast(c, C1.Win.C1FlexGrid.C1FlexGrid)
+            If g IsNot Nothing Then
+                For k = 1 To g.Cols.Count - 1
+                    Dim liste = g.Cols(k).ComboList
+                    g(2, k) = If(k = 1, "01.02.2021", If(g.Cols(k).DataType Is GetType(Boolean), CObj(True), If(liste <> "", liste.Split("|"c).Last(), "3")))
+                Next
+            ElseIf TypeOf c Is CheckBox Then
+                DirectCast(c, CheckBox).Checked = True
+            ElseIf TypeOf c Is C1.Win.C1Input.C1DateEdit Then
+                DirectCast(c, C1.Win.C1Input.C1DateEdit).Value = #3/15/2021#
+            ElseIf TypeOf c Is C1.Win.C1Input.C1TextBox Then
+                Dim t = DirectCast(c, C1.Win.C1Input.C1TextBox)
+                t.Value = If(t.DataType Is GetType(String), CObj("Köln " & t.Name), 12.5)
+            End If
+        Next
+    End Sub
+
+    ''' <summary>A table Form1 keeps in a private field (effective-rate and present-value derivations).</summary>
+    Private Shared Function Tableau(name As String) As C1.Win.C1FlexGrid.C1FlexGrid
+        Return GetType(Form1).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)
+    End Function
+
+    ''' <summary>Runs work, then puts the settings file and the loaded settings back as they were.</summary>
+    Private Shared Sub MitEinstellungen(work As Action)
+        Dim alt = If(IO.File.Exists(Module1.dateiVerwaltung), IO.File.ReadAllBytes(Module1.dateiVerwaltung), Nothing)
+        Try
+            work()
+        Finally
+            If alt Is Nothing Then IO.File.Delete(Module1.dateiVerwaltung) Else IO.File.WriteAllBytes(Module1.dateiVerwaltung, alt)
+            Module1.fgVW.Clear()
+            Module1.Verwaltungladen()
+        End Try
+    End Sub
+
+    ''' <summary>The header the program gave a table's last print or preview.</summary>
+    Private Shared Function Kopf(g As C1.Win.C1FlexGrid.C1FlexGrid) As String
+        Return GetType(C1.Win.C1FlexGrid.GridPrinter).GetField("Header", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(g.PrintParameters)
+    End Function
+
+    ''' <summary>A file of the program's data folder, deleted first.</summary>
+    Private Shared Function Ablage(name As String) As String
+        Dim pfad = IO.Path.Combine(Module1.appdatapath, name)
+        IO.File.Delete(pfad)
+        Return pfad
+    End Function
+
 #Region "Jobs"
     <Fact>
     Public Sub Start_AsksTheExpiryCheck_ThenShowsTheWindowWithGridsAndSettings()
@@ -250,6 +339,188 @@ Partial Public Class KreditrechnerBTests
                 Assert.True(Ui.Seen.All(Function(s) s.EndsWith("Möchten Sie nun speichern ?")))
             End Sub, "Cancel", "Cancel", "No")
     End Sub
+
+    <Fact>
+    Public Sub Datei_SaveAsNewOpen_BringsBackWhatWasEntered_AndTheTreeMarks()
+        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "kb-datei.PKR")
+        IO.File.Delete(pfad)
+        Run(Sub()
+                Loan(24)
+                f.Bezeichnung.Text = "Wohnung Köln"
+                f.Tree.Nodes(0).Nodes(0).Checked = True
+                f.Tree.Nodes(1).Nodes(2).Checked = True
+                Datei(pfad)
+                f.SpeichernUnterToolStripMenuItem1.PerformClick()
+                Assert.EndsWith(pfad, f.Text)
+                f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(2)
+                f.LVName.Text = "Rente" : f.LVRate.Value = 100
+                f.SpeichernUnterToolStripMenuItem.PerformClick()
+                f.NeuToolStripMenuItem.PerformClick()
+                Assert.Equal({"", "0", "False"}, {f.Bezeichnung.Text, f.Darlehensbetrag.Text, CStr(f.Tree.Nodes(0).Nodes(0).Checked)})
+                f.ÖffnenToolStripMenuItem.PerformClick()
+                Assert.Equal({"Wohnung Köln", "10000", "24", "True"}, {f.Bezeichnung.Text, f.Darlehensbetrag.Text, f.Zinsbindung.Text, CStr(f.RadioButton4.Checked)})
+                Assert.True(f.Tree.Nodes(0).Nodes(0).Checked And f.Tree.Nodes(1).Nodes(2).Checked)
+                f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(2)
+                Assert.Equal({"Rente", "100"}, {f.LVName.Text, f.LVRate.Text})
+            End Sub)
+        IO.File.Delete(pfad)
+    End Sub
+
+    <Fact>
+    Public Sub Drucken_PlanPreviewOrPrint_EffectiveRateAndPresentValue_AndTheMenuItem()
+        Run(Sub() MitEinstellungen(Sub()
+                                       Module1.fgVW(15, 1) = "1" : Module1.fgVW(2, 1) = "Bank Müller"
+                                       Loan(24)
+                                       f.Bezeichnung.Text = "Haus"
+                                       Rechnen()
+                                       Dim wahl = 0, gesehen As New List(Of String), gedruckt = 0
+                                       Dim plan = f.fgS.PrintParameters.PrintDocument
+                                       AddHandler plan.PrintPage, Sub(s, e) If Not plan.PrintController.IsPreview Then gedruckt += 1
+                                       Ui.OnDialog = Sub(d)
+                                                         Dim db = TryCast(d, Drucken_Button)
+                                                         If db IsNot Nothing Then
+                                                             Dim knöpfe = {db.rb1, db.rb2, db.rb3, db.rb4}
+                                                             knöpfe(wahl).Checked = True
+                                                             db.OK_Button.PerformClick()
+                                                         ElseIf TypeOf d Is PrintPreviewDialog Then
+                                                             Dim doc = DirectCast(d, PrintPreviewDialog).Document
+                                                             gesehen.Add(If(doc Is plan, "Plan", If(doc Is Tableau("fgefftableau").PrintParameters.PrintDocument, "Effektivzins", "Barwert")))
+                                                             d.Close()
+                                                         Else
+                                                             gesehen.Add("Seite einrichten")
+                                                             Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                         End If
+                                                     End Sub
+                                       For Each wahl In {0, 1, 2, 3}
+                                           f.p.PerformClick()
+                                       Next
+                                       f.DruckenToolStripMenuItem1.PerformClick()
+                                       Assert.Equal({"Seite einrichten", "Plan", "Effektivzins", "Barwert", "Seite einrichten"}, gesehen)
+                                       Assert.Equal(2, gedruckt)
+                                       Assert.Equal("Annuitätendarlehen Haus", Kopf(f.fgS))
+                                       Assert.Equal(vbLf & vbLf & "Bank Müller" & vbLf & Format(Today, "d") & vbTab & vbTab & "Seite {0} / {1}", Module1.Fußzeile)
+                                       Assert.Matches("^Effektivzinssatz  Annuitätendarlehen Haus 6,1\d* %$", Kopf(Tableau("fgefftableau")))
+                                       Assert.StartsWith("Barwert  Annuitätendarlehen Haus bei 10% =", Kopf(Tableau("fgBarwerttableau")))
+                                       Assert.Equal("", f.TTs.Text)
+                                   End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Pdf_WritesKreditePdf_APageFor40RowsOfTheTableShown()
+        Dim pdf = Ablage("Kredite.pdf")
+        Run(Sub()
+                Loan(60)
+                Rechnen()
+                f.Combo6.SelectedIndex = 1
+                f.Export.PerformClick()
+                ' written once; opening it fails here and the code's Catch says so
+                Assert.Equal({"Es ist bereits eine Datei mit gleichem Namen geöffnet !"}, Ui.Seen)
+                Assert.False(IO.File.Exists(Ablage("Kredite_1.pdf")))
+                Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
+                Assert.Equal(CInt(Math.Ceiling((f.fg.Rows.Count - 1) / 40)), doc.PageCount)
+                Assert.True(doc.PageCount > 1 And doc.Pages(0).Width > doc.Pages(0).Height)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Excel_WritesKrediteXls_WithHeaderFooterCodes_FrozenRow_AndPageSetup()
+        Dim xls = Ablage("Kredite.xls")
+        Run(Sub() MitEinstellungen(Sub()
+                                       Module1.fgVW(15, 1) = "1" : Module1.fgVW(2, 1) = "Bank Müller"
+                                       Loan(24)
+                                       f.Bezeichnung.Text = "Haus"
+                                       Rechnen()
+                                       f.ToolStripExcel.PerformClick()
+                                       Assert.StartsWith("Fehler: ", Ui.Seen.Single())
+                                       Assert.Equal(1, f.fgS.Rows.Fixed)
+                                       Using s = IO.File.OpenRead(xls)
+                                           Dim sh = New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
+                                           Assert.Equal(CStr(f.fgS(0, 1)), sh.GetRow(0).GetCell(0).StringCellValue)
+                                           Assert.Equal(f.fgS.Rows.Count - 1, sh.LastRowNum)
+                                           Assert.Equal(1, CInt(sh.PaneInformation.HorizontalSplitTopRow))
+                                           Assert.True(sh.PrintSetup.Landscape)
+                                           Assert.Equal({1, 1.2, 0.3}, {sh.GetMargin(NPOI.SS.UserModel.MarginType.TopMargin), sh.GetMargin(NPOI.SS.UserModel.MarginType.BottomMargin), sh.GetMargin(NPOI.SS.UserModel.MarginType.HeaderMargin)})
+                                           Assert.Equal(vbCr & "Annuitätendarlehen Haus", sh.Header.Left)
+                                           Assert.Equal({vbCr & "Bank Müller" & vbCr & "&D", "Seite: &P/&N"}, {sh.Footer.Left, sh.Footer.Right})
+                                       End Using
+                                       ' the print headers take it again
+                                       Assert.Equal("Annuitätendarlehen Haus", Module1.Kopfzeile)
+                                   End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Verwaltung_ShowsTheSettingsOfTheFile_AndSpeichernKeepsThemOverARestart()
+        Run(Sub() MitEinstellungen(Sub()
+                                       Ui.OnDialog = Sub(d)
+                                                         Dim v = DirectCast(d, Verwaltung)
+                                                         v.F1.Value = "Bank Müller" : v.ComboV3.SelectedIndex = 4 : v.F14.Value = 7.5 : v.Check3.Checked = True
+                                                         v.ToolStripButtonSpeichern.PerformClick()
+                                                     End Sub
+                                       f.VerwaltungToolStripMenuItem.PerformClick()
+                                       ' as after a restart
+                                       Module1.fgVW.Clear()
+                                       Module1.Verwaltungladen()
+                                       Dim gezeigt = ""
+                                       Ui.OnDialog = Sub(d)
+                                                         Dim v = DirectCast(d, Verwaltung)
+                                                         gezeigt = v.F1.Text & "|" & v.ComboV3.Text & "|" & v.F14.Text & "|" & v.Check3.Checked
+                                                         d.Close()
+                                                     End Sub
+                                       f.VerwaltungToolStripMenuItem.PerformClick()
+                                       Assert.Equal("Bank Müller|Barwert-Klassik|7,5|True", gezeigt)
+                                       Assert.Equal({"Bank Müller", "4", "7,5", "1"}, {CStr(Module1.fgVW(2, 1)), CStr(Module1.fgVW(20, 1)), CStr(Module1.fgVW(21, 1)), CStr(Module1.fgVW(15, 1))})
+                                   End Sub))
+    End Sub
+
+    <Fact>
+    Public Sub Extras_AndHelp_GoToTheirWindowOrToProcessStart()
+        Run(Sub()
+                Dim kalender As Form3a = Nothing, hilfe = 0
+                Ui.OnDialog = Sub(d)
+                                  kalender = DirectCast(d, Form3a)
+                                  d.Close()
+                              End Sub
+                f.KalenderToolStripMenuItem.PerformClick()
+                Assert.Equal(New Size(3, 4), kalender.MonthCalendar1.CalendarDimensions)
+                f.TaschenrechnerToolStripMenuItem.PerformClick()
+                f.ImpressumToolStripMenuItem.PerformClick()
+                f.NutzungsbestimmungenToolStripMenuItem.PerformClick()
+                f.ToolStripMenuItem3.PerformClick()
+                Assert.Equal(3, Ui.Seen.Count)
+                Assert.Equal("Der Windows-Taschnrechner wurde nicht gefunden", Ui.Seen(0))
+                Assert.True(Ui.Seen.Skip(1).All(Function(s) s.StartsWith("Fehler: ")))
+                AddHandler f.HelpRequested, Sub(s, e) hilfe += 1
+                f.Bezeichnung.Focus()
+                f.HilfeToolStripMenuItem.PerformClick()
+                Assert.Equal(1, hilfe)
+                Assert.Equal("", f.Bezeichnung.Text)
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Bearbeiten_UndoCopyPasteCut_ActOnTheFocusedField()
+        Run(Sub()
+                ' as a user's click into the field gives the window the keyboard
+                Ui.Xdo("windowfocus " & f.Handle.ToInt64())
+                Ui.Wait(300)
+                f.Bezeichnung.Focus()
+                f.Bezeichnung.Text = "Haus"
+                For Each t In {(f.RückgängigToolStripMenuItem, "Hau"), (f.KopierenToolStripMenuItem, "Wohnung"), (f.EinfügenToolStripMenuItem, "Hau"), (f.AusschneidenToolStripMenuItem, "")}
+                    t.Item1.PerformClick()
+                    Ui.Wait(300)
+                    If t.Item1 Is f.KopierenToolStripMenuItem Then f.Bezeichnung.Text = "Wohnung"
+                    Assert.Equal(t.Item2, f.Bezeichnung.Text)
+                Next
+            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Beenden_EndsTheProgram()
+        Dim p = Ui.Launch("KreditrechnerB.exe")
+        Assert.True(Ui.PassExpiryCheck("^Allround - Kreditrechner"))
+        ' The menu "Datei", then its item "Beenden".
+        Assert.True(Ui.Click("^Allround - Kreditrechner", Function() Ui.Click("^Allround - Kreditrechner", Function() p.WaitForExit(500), 79, 161, 1), 37, 14))
+    End Sub
 #End Region
 #Region "Rules"
     <Fact>
@@ -376,6 +647,55 @@ Partial Public Class KreditrechnerBTests
                                           End Function)
                 Assert.Equal({False, False, False, True}, typed)
             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub Datei_EveryInputOfEachKindAndEveryTreeMarkComesBack()
+        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "kb-alles.PKR")
+        IO.File.Delete(pfad)
+        Run(Sub()
+                Dim slots = {f.Tree.Nodes(0).Nodes(1), f.Tree.Nodes(1).Nodes(2), f.Tree.Nodes(2).Nodes(3), f.Tree.Nodes(3).Nodes(4)}
+                Dim tabs As Control() = {f.TabC, f.TabD, f.TabInvest, f.TabRatenKredit}
+                Dim vorher As New List(Of List(Of String))
+                Datei(pfad)
+                For k = 0 To 3
+                    f.Tree.SelectedNode = slots(k)
+                    Ausfüllen(tabs(k))
+                    vorher.Add(Eingaben(tabs(k)))
+                    slots(k).Checked = True
+                    f.ToolStripButtonSpeichern.PerformClick()
+                Next
+                Dim marken = Function() String.Concat(From n As TreeNode In f.Tree.Nodes, m As TreeNode In n.Nodes Select If(m.Checked, "x", "-"))
+                f.NeuToolStripMenuItem.PerformClick()
+                Assert.Equal(New String("-"c, 20), marken())
+                f.ÖffnenToolStripMenuItem.PerformClick()
+                Assert.Equal("-x-----x-----x-----x", marken())
+                For k = 0 To 3
+                    f.Tree.SelectedNode = slots(k)
+                    Assert.Equal(vorher(k), Eingaben(tabs(k)))
+                Next
+            End Sub)
+        IO.File.Delete(pfad)
+    End Sub
+
+    <Fact>
+    Public Sub Barwert_EachMethodOfSettingsRow20_AtTheRateOfRow21_HeadsThePresentValueOfItsTable()
+        Run(Sub() MitEinstellungen(Sub()
+                                       Module1.fgVW(21, 1) = "5"
+                                       Loan(24)
+                                       Rechnen()
+                                       Ui.OnDialog = Sub(d)
+                                                         If TypeOf d Is Drucken_Button Then DirectCast(d, Drucken_Button).rb4.Checked = True : DirectCast(d, Drucken_Button).OK_Button.PerformClick() Else d.Close()
+                                                     End Sub
+                                       Dim bt = Tableau("fgBarwerttableau")
+                                       For m = 0 To 4
+                                           Module1.fgVW(20, 1) = CStr(m)
+                                           f.p.PerformClick()
+                                           ' the instalments run through the 29.02.2020
+                                           Assert.EndsWith("5,00000%", bt(0, 6))
+                                           Assert.Equal("Barwert  Annuitätendarlehen  bei 5% =" & Math.Round(CDbl(Last(bt, 8)), 2), Kopf(bt))
+                                       Next
+                                   End Sub))
     End Sub
 #End Region
 End Class
