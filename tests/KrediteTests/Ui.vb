@@ -52,13 +52,19 @@ Public Module Ui
     Private Sub Answer(sender As Object, e As EventArgs)
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
             If Not f.Visible OrElse Not f.Modal Then Continue For
-            If f.GetType().Name = "MessageBoxForm" Then
-                Seen.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
-                Dim want = If(answers.Count > 0, answers.Dequeue(), Nothing)
-                f.Controls.OfType(Of Button).First(Function(b) b.Text = want OrElse want Is Nothing AndAlso (b.Text = "OK" OrElse b.Text = "Yes")).PerformClick()
-            ElseIf OnDialog IsNot Nothing Then
-                OnDialog(f)
-            End If
+            Try
+                If f.GetType().Name = "MessageBoxForm" Then
+                    Seen.Add(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
+                    Dim want = If(answers.Count > 0, answers.Dequeue(), Nothing)
+                    f.Controls.OfType(Of Button).First(Function(b) b.Text = want OrElse want Is Nothing AndAlso (b.Text = "OK" OrElse b.Text = "Yes")).PerformClick()
+                ElseIf OnDialog IsNot Nothing Then
+                    OnDialog(f)
+                End If
+            Catch ex As Exception
+                ' A box the test did not expect fails the test instead of hanging the run.
+                failure = ex
+                f.Close()
+            End Try
         Next
     End Sub
 

@@ -518,8 +518,9 @@ Public Class VorfaelligkeitTests
 
     <Fact>
     Public Sub Datei_SaveAsNewOpenSave_AndClosingAsksToSave()
-        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "vf-datei.PKR")
+        Dim pfad As String = Nothing
         Ui.Run(Sub()
+                   pfad = Neu("vf-datei.PKR")
                    Kredit()
                    F.Bezeichnung.Text = "Wohnung Köln"
                    F.QE.Text = "Notiz: Bank Müller" & vbLf & "Zeile 2"
@@ -534,6 +535,8 @@ Public Class VorfaelligkeitTests
                    Ui.OnDialog = Nothing
                    F.zins.Value = 7
                    F.ToolStripButtonSpeichern.PerformClick()
+               End Sub)
+        Ui.Run(Sub()
                    F.RadioButton2.PerformClick()
                    F.Close()
                    Assert.StartsWith("Nicht gespeicherte Daten gehen beim Beenden", Ui.Seen.Single())
@@ -584,8 +587,8 @@ Public Class VorfaelligkeitTests
 
     <Fact>
     Public Sub Pdf_TableAndResult_OneFileWithAPageFor40Rows()
-        Dim pdf = Neu("Kredite.pdf")
         Ui.Run(Sub()
+                   Dim pdf = Neu("Kredite.pdf")
                    Kredit()
                    F.Bezeichnung.Text = "Haus"
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
@@ -603,19 +606,19 @@ Public Class VorfaelligkeitTests
                    doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                    Assert.Equal(1, doc.PageCount)
                    Assert.True(doc.Pages(0).Width < doc.Pages(0).Height)
+                   IO.File.Delete(pdf)
                End Sub)
-        IO.File.Delete(pdf)
     End Sub
 
     <Fact>
     Public Sub Excel_TableAndResult_WithHeaderFooterAndFrozenRow()
-        Dim xls = Neu("Kredite.xls")
-        Dim blatt = Function()
-                        Using s = IO.File.OpenRead(xls)
-                            Return New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
-                        End Using
-                    End Function
         Ui.Run(Sub()
+                   Dim xls = Neu("Kredite.xls")
+                   Dim blatt = Function()
+                                   Using s = IO.File.OpenRead(xls)
+                                       Return New NPOI.HSSF.UserModel.HSSFWorkbook(s).GetSheetAt(0)
+                                   End Using
+                               End Function
                    Fest()
                    F.Bezeichnung.Text = "Haus"
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
@@ -633,8 +636,8 @@ Public Class VorfaelligkeitTests
                    sh = blatt()
                    Assert.False(sh.PrintSetup.Landscape)
                    Assert.Equal("Darlehensbetrag", sh.GetRow(1).GetCell(0).StringCellValue)
+                   IO.File.Delete(xls)
                End Sub)
-        IO.File.Delete(xls)
     End Sub
 
     <Fact>
@@ -739,13 +742,9 @@ Public Class VorfaelligkeitTests
     <Fact>
     Public Sub Beenden_EndsTheProgram()
         Dim p = Ui.Launch("Vorfälligkeit.exe")
-        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""Update pr""") & " Return")
-        Ui.Xdo("key --window " & Ui.Xdo("search --sync --name ""^Vorf.*lligkeit$""") & " Return")
-        Dim fenster = Ui.Xdo("search --sync --name ""^Kredite - Vorf""")
-        Assert.False(p.HasExited)
-        Ui.Xdo("mousemove --window " & fenster & " 37 15 click 1")
-        Ui.Xdo("mousemove --window " & fenster & " 80 163 click 1")
-        Assert.True(p.WaitForExit(15000))
+        Assert.True(Ui.PassExpiryCheck("^Kredite - Vorf"))
+        ' The menu "Datei", then its item "Beenden".
+        Assert.True(Ui.Click("^Kredite - Vorf", Function() Ui.Click("^Kredite - Vorf", Function() p.WaitForExit(500), 80, 163, 1), 37, 15))
     End Sub
 
 #End Region
@@ -776,8 +775,8 @@ Public Class VorfaelligkeitTests
 
     <Fact>
     Public Sub Datei_EveryInputComesBackAfterOpen()
-        Dim pfad = IO.Path.Combine(IO.Path.GetTempPath(), "vf-alles.PKR")
         Ui.Run(Sub()
+                   Dim pfad = Neu("vf-alles.PKR")
                    Fest()
                    F.combo1.SelectedIndex = 1
                    F.Disagio.Value = 2.5
@@ -808,14 +807,14 @@ Public Class VorfaelligkeitTests
                    Dateidialog(pfad)
                    F.ÖffnenToolStripMenuItem.PerformClick()
                    Assert.Equal(vorher, Eingaben())
+                   IO.File.Delete(pfad)
                End Sub)
-        IO.File.Delete(pfad)
     End Sub
 
     <Fact>
     Public Sub Überschrift_WhenSettingsRow23IsOne_EachOutputAsksForIt()
-        Dim xls = Neu("Kredite.xls")
         Ui.Run(Sub()
+                   Dim xls = Neu("Kredite.xls")
                    Fest()
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
                    Module1.fgVW(23, 1) = "1"
@@ -839,9 +838,8 @@ Public Class VorfaelligkeitTests
                    Finally
                        Module1.fgVW(23, 1) = Nothing
                    End Try
+                   Neu("Kredite.xls") : Neu("Kredite.pdf")
                End Sub)
-        IO.File.Delete(xls)
-        IO.File.Delete(Neu("Kredite.pdf"))
     End Sub
 
     <Fact>
@@ -865,9 +863,8 @@ Public Class VorfaelligkeitTests
                    F.TabelleToolStripMenuItem.PerformClick()
                    Assert.Equal(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d"), Module1.Fußzeile.Substring(Module1.Fußzeile.IndexOf(vbLf & "©")))
                    Assert.DoesNotContain("&", Module1.Fußzeile)
+                   Neu("Kredite.xls") : Neu("Kredite.pdf")
                End Sub)
-        IO.File.Delete(Neu("Kredite.xls"))
-        IO.File.Delete(Neu("Kredite.pdf"))
     End Sub
 
 #End Region
