@@ -61,25 +61,10 @@ Partial Public Class KreditrechnerBTests
         Return CStr(f.fgErgebnisKurz(row, 2))
     End Function
 
-    ''' <summary>Every control (and child) of c.</summary>
-    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) Alle(x).Prepend(x))
-    End Function
-
-    ''' <summary>Answers the file dialogs as a user does: types the path and clicks Save or Open.</summary>
-    Private Shared Sub Datei(pfad As String)
-        Ui.OnDialog = Sub(d)
-                          Dim feld = d.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                          If feld Is Nothing Then Return
-                          feld.Text = pfad
-                          d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                      End Sub
-    End Sub
-
     ''' <summary>What a user entered on a component's tabs: every box, choice, check and table cell.</summary>
     Private Shared Function Eingaben(tab As Control) As List(Of String)
         Dim e As New List(Of String)
-        For Each c In Alle(tab)
+        For Each c In Ui.Alle(tab)
             Dim g = TryCast(c, C1.Win.C1FlexGrid.C1FlexGrid)
             If g IsNot Nothing Then
                 For r = 1 To 49
@@ -98,12 +83,12 @@ Partial Public Class KreditrechnerBTests
 
     ''' <summary>Gives every input on a component's tabs a value other than the one Neu sets.</summary>
     Private Shared Sub Ausfüllen(tab As Control)
-        For Each c In Alle(tab)
+        For Each c In Ui.Alle(tab)
             If TypeOf c Is RadioButton Then DirectCast(c, RadioButton).Checked = True
             Dim cb = TryCast(c, ComboBox)
             If cb IsNot Nothing Then cb.SelectedIndex = cb.Items.Count - 1
         Next
-        For Each c In Alle(tab)
+        For Each c In Ui.Alle(tab)
             Dim g = TryCast(c, C1.Win.C1FlexGrid.C1FlexGrid)
             If g IsNot Nothing Then
                 For k = 1 To g.Cols.Count - 1
@@ -349,7 +334,7 @@ Partial Public Class KreditrechnerBTests
                 f.Bezeichnung.Text = "Wohnung Köln"
                 f.Tree.Nodes(0).Nodes(0).Checked = True
                 f.Tree.Nodes(1).Nodes(2).Checked = True
-                Datei(pfad)
+                Ui.Dateidialog(pfad)
                 f.SpeichernUnterToolStripMenuItem1.PerformClick()
                 Assert.EndsWith(pfad, f.Text)
                 f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(2)
@@ -388,7 +373,7 @@ Partial Public Class KreditrechnerBTests
                                                              d.Close()
                                                          Else
                                                              gesehen.Add("Seite einrichten")
-                                                             Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                             Ui.Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                                          End If
                                                      End Sub
                                        For Each wahl In {0, 1, 2, 3}
@@ -657,7 +642,7 @@ Partial Public Class KreditrechnerBTests
                 Dim slots = {f.Tree.Nodes(0).Nodes(1), f.Tree.Nodes(1).Nodes(2), f.Tree.Nodes(2).Nodes(3), f.Tree.Nodes(3).Nodes(4)}
                 Dim tabs As Control() = {f.TabC, f.TabD, f.TabInvest, f.TabRatenKredit}
                 Dim vorher As New List(Of List(Of String))
-                Datei(pfad)
+                Ui.Dateidialog(pfad)
                 For k = 0 To 3
                     f.Tree.SelectedNode = slots(k)
                     Ausfüllen(tabs(k))

@@ -68,6 +68,21 @@ Public Module Ui
         Next
     End Sub
 
+    ''' <summary>Every control (and child) of c.</summary>
+    Public Function Alle(c As Control) As IEnumerable(Of Control)
+        Return c.Controls.Cast(Of Control).SelectMany(Function(x) Alle(x).Prepend(x))
+    End Function
+
+    ''' <summary>Answers the next file dialog as a user does: types the path and clicks Save or Open.</summary>
+    Public Sub Dateidialog(pfad As String)
+        OnDialog = Sub(d)
+                       Dim feld = d.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
+                       If feld Is Nothing Then Return
+                       feld.Text = pfad
+                       d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                   End Sub
+    End Sub
+
     ''' <summary>Lets the UI thread's loop run for a while, so that boxes get answered.</summary>
     Public Sub Wait(ms As Integer)
         Dim stopAt = Now.AddMilliseconds(ms)

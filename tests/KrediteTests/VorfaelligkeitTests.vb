@@ -489,21 +489,6 @@ Public Class VorfaelligkeitTests
         Return pfad
     End Function
 
-    ''' <summary>Every control (and child) of c.</summary>
-    Private Shared Function Alle(c As Control) As IEnumerable(Of Control)
-        Return c.Controls.Cast(Of Control).SelectMany(Function(x) Alle(x).Prepend(x))
-    End Function
-
-    ''' <summary>Answers the next file dialog as a user does: types the path and clicks Save or Open.</summary>
-    Private Shared Sub Dateidialog(pfad As String)
-        Ui.OnDialog = Sub(d)
-                          Dim feld = d.Controls.OfType(Of ComboBox).FirstOrDefault(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown)
-                          If feld Is Nothing Then Return
-                          feld.Text = pfad
-                          d.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                      End Sub
-    End Sub
-
     ''' <summary>Runs work with the settings file as it was, and puts that file and the settings back.</summary>
     Private Shared Sub MitEinstellungen(work As Action)
         Dim alt = If(IO.File.Exists(Module1.dateiVerwaltung), IO.File.ReadAllBytes(Module1.dateiVerwaltung), Nothing)
@@ -524,12 +509,12 @@ Public Class VorfaelligkeitTests
                    Kredit()
                    F.Bezeichnung.Text = "Wohnung Köln"
                    F.QE.Text = "Notiz: Bank Müller" & vbLf & "Zeile 2"
-                   Dateidialog(pfad)
+                   Ui.Dateidialog(pfad)
                    F.SpeichernUnterToolStripMenuItem1.PerformClick()
                    Assert.EndsWith(pfad, F.Text)
                    F.NeuToolStripMenuItem.PerformClick()
                    Assert.Equal({"", "", 0.0}, {F.Bezeichnung.Text, F.QE.Text, CDbl(F.zins.Value)})
-                   Dateidialog(pfad)
+                   Ui.Dateidialog(pfad)
                    F.ÖffnenToolStripMenuItem.PerformClick()
                    Assert.Equal({"Wohnung Köln", "Notiz: Bank Müller" & vbLf & "Zeile 2", "6"}, {F.Bezeichnung.Text, F.QE.Text, F.zins.Text})
                    Ui.OnDialog = Nothing
@@ -569,7 +554,7 @@ Public Class VorfaelligkeitTests
                                      Dim v = TryCast(d, PrintPreviewDialog)
                                      dialoge.Add(If(v Is Nothing, "Seite einrichten", "Vorschau " & If(v.Document Is G("fg").PrintParameters.PrintDocument, "fg", "fgErgebnisKurz")))
                                      direkt = v Is Nothing
-                                     If v IsNot Nothing Then d.Close() Else Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                     If v IsNot Nothing Then d.Close() Else Ui.Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                  End Sub
                    F.p.PerformButtonClick()
                    Assert.Equal(vbLf & "Festdarlehen Haus", Module1.Kopfzeile)
@@ -754,7 +739,7 @@ Public Class VorfaelligkeitTests
     ''' <summary>What a user entered on the tabs: every box, choice, table cell and the notes.</summary>
     Private Shared Function Eingaben() As List(Of String)
         Dim e As New List(Of String)
-        For Each c In Alle(F.TabC)
+        For Each c In Ui.Alle(F.TabC)
             Dim g = TryCast(c, C1FlexGrid)
             If g IsNot Nothing Then
                 For r = 1 To g.Rows.Count - 1
@@ -800,11 +785,11 @@ Public Class VorfaelligkeitTests
                    G("fgSteu")(1, 1) = "2020" : G("fgSteu")(1, 2) = "30"
                    For i = 1 To 12 : G("fgWZins")(i, 2) = CStr(i / 4) : Next
                    Dim vorher = Eingaben()
-                   Dateidialog(pfad)
+                   Ui.Dateidialog(pfad)
                    F.SpeichernUnterToolStripMenuItem1.PerformClick()
                    F.NeuToolStripMenuItem.PerformClick()
                    Assert.NotEqual(vorher, Eingaben())
-                   Dateidialog(pfad)
+                   Ui.Dateidialog(pfad)
                    F.ÖffnenToolStripMenuItem.PerformClick()
                    Assert.Equal(vorher, Eingaben())
                    IO.File.Delete(pfad)
