@@ -113,14 +113,10 @@ Partial Public Class KreditrechnerBTests
 
     ''' <summary>Runs work, then puts the settings file and the loaded settings back as they were.</summary>
     Private Shared Sub MitEinstellungen(work As Action)
-        Dim alt = If(IO.File.Exists(Module1.dateiVerwaltung), IO.File.ReadAllBytes(Module1.dateiVerwaltung), Nothing)
-        Try
-            work()
-        Finally
-            If alt Is Nothing Then IO.File.Delete(Module1.dateiVerwaltung) Else IO.File.WriteAllBytes(Module1.dateiVerwaltung, alt)
-            Module1.fgVW.Clear()
-            Module1.Verwaltungladen()
-        End Try
+        Ui.MitDatei(Module1.dateiVerwaltung, work, Sub()
+                                                       Module1.fgVW.Clear()
+                                                       Module1.Verwaltungladen()
+                                                   End Sub)
     End Sub
 
     ''' <summary>The header the program gave a table's last print or preview.</summary>

@@ -83,6 +83,17 @@ Public Module Ui
                    End Sub
     End Sub
 
+    ''' <summary>Runs work, then puts the file back as it was and runs reload.</summary>
+    Public Sub MitDatei(datei As String, work As Action, reload As Action)
+        Dim alt = If(File.Exists(datei), File.ReadAllBytes(datei), Nothing)
+        Try
+            work()
+        Finally
+            If alt Is Nothing Then File.Delete(datei) Else File.WriteAllBytes(datei, alt)
+            reload()
+        End Try
+    End Sub
+
     ''' <summary>Lets the UI thread's loop run for a while, so that boxes get answered.</summary>
     Public Sub Wait(ms As Integer)
         Dim stopAt = Now.AddMilliseconds(ms)

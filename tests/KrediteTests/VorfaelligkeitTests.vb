@@ -489,16 +489,12 @@ Public Class VorfaelligkeitTests
         Return pfad
     End Function
 
-    ''' <summary>Runs work with the settings file as it was, and puts that file and the settings back.</summary>
+    ''' <summary>Runs work, then puts the settings file and the loaded settings back as they were.</summary>
     Private Shared Sub MitEinstellungen(work As Action)
-        Dim alt = If(IO.File.Exists(Module1.dateiVerwaltung), IO.File.ReadAllBytes(Module1.dateiVerwaltung), Nothing)
-        Try
-            work()
-        Finally
-            If alt Is Nothing Then IO.File.Delete(Module1.dateiVerwaltung) Else IO.File.WriteAllBytes(Module1.dateiVerwaltung, alt)
-            Module1.fgVW.Clear()
-            Module1.Verwaltungladen()
-        End Try
+        Ui.MitDatei(Module1.dateiVerwaltung, work, Sub()
+                                                       Module1.fgVW.Clear()
+                                                       Module1.Verwaltungladen()
+                                                   End Sub)
     End Sub
 
     <Fact>
