@@ -73,6 +73,6 @@ Public Class KrediteGesamtTests
         Dim p = Ui.Launch("KrediteGesamt.exe")
         Assert.True(Ui.PassExpiryCheck("^Kredit - Rechner"))
         ' The menu "Beenden", then its item.
-        Assert.True(Ui.Click("^Kredit - Rechner", Function() Ui.Click("^Kredit - Rechner", Function() p.WaitForExit(500), 100, 36, 1), 90, 12))
+        Assert.True(Ui.EndsByMenu(p, "^Kredit - Rechner", 90, 12, 100, 36))
     End Sub
 End Class

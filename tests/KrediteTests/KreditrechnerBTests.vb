@@ -500,7 +500,7 @@ Partial Public Class KreditrechnerBTests
         Dim p = Ui.Launch("KreditrechnerB.exe")
         Assert.True(Ui.PassExpiryCheck("^Allround - Kreditrechner"))
         ' The menu "Datei", then its item "Beenden".
-        Assert.True(Ui.Click("^Allround - Kreditrechner", Function() Ui.Click("^Allround - Kreditrechner", Function() p.WaitForExit(500), 79, 161, 1), 37, 14))
+        Assert.True(Ui.EndsByMenu(p, "^Allround - Kreditrechner", 37, 14, 79, 161))
     End Sub
 #End Region
 #Region "Rules"

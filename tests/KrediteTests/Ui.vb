@@ -142,6 +142,11 @@ Public Module Ui
         Return False
     End Function
 
+    ''' <summary>Clicks a menu of a launched program's window, then its item, until the program ends.</summary>
+    Public Function EndsByMenu(p As Process, window As String, menuX As Integer, menuY As Integer, itemX As Integer, itemY As Integer) As Boolean
+        Return Click(window, Function() Click(window, Function() p.WaitForExit(500), itemX, itemY, 1), menuX, menuY)
+    End Function
+
     ''' <summary>Whether a window whose name matches is visible.</summary>
     Public Function Shown(name As String) As Boolean
         Return Xdo("search --onlyvisible --name """ & name & """") IsNot Nothing

@@ -725,7 +725,7 @@ Public Class VorfaelligkeitTests
         Dim p = Ui.Launch("Vorfälligkeit.exe")
         Assert.True(Ui.PassExpiryCheck("^Kredite - Vorf"))
         ' The menu "Datei", then its item "Beenden".
-        Assert.True(Ui.Click("^Kredite - Vorf", Function() Ui.Click("^Kredite - Vorf", Function() p.WaitForExit(500), 80, 163, 1), 37, 15))
+        Assert.True(Ui.EndsByMenu(p, "^Kredite - Vorf", 37, 15, 80, 163))
     End Sub
 
 #End Region
