@@ -47,6 +47,16 @@ Partial Public Class Form1
             fg(0, 28) = "Kontostand"
             fg(0, 29) = "Darlehensart"
 
+            Select Case Combo6.SelectedIndex
+
+                Case 3
+                    ' Table 3 takes its title suffix from the Combo6 on BerechnenButton, not from
+                    ' this form.
+                    GroupBox2.Text = "Tabelle - Vorfälligkeitsentschädigung - " & BerechnenButton.Combo6.Text
+                Case Else
+                    GroupBox2.Text = "Tabelle - " & Combo6.Text
+            End Select
+
             If Combo6.SelectedIndex = 0 Then
 
                 fg.Location = New Point(6, 20)

@@ -89,6 +89,7 @@ Partial Public Class Form1
         End If
     End Sub
     Private Sub fgzins_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgzins.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fgzins.Item(fgzins.Row, fgzins.Col)) > 0 Then
@@ -297,6 +298,7 @@ Partial Public Class Form1
         inhalt = ""
     End Sub
     Private Sub fggebühr_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fggebühr.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fggebühr.Item(fggebühr.Row, fggebühr.Col)) > 0 Then

@@ -6,6 +6,7 @@ Partial Public Class Form1
 
 
     Private Sub fgrate_cellchanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgrate.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 ' An empty cell is not checked and keeps its current style.
@@ -125,6 +126,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub fgAusz_cellchanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgAusz.CellChanged
+        If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
                 If Len(fgAusz(fgAusz.Row, fgAusz.Col)) > 0 Then

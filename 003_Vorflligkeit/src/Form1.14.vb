@@ -283,15 +283,6 @@ Partial Public Class Form1
                 If Combo6.SelectedIndex <> 0 Then Combo6.SelectedIndex = 0
             End If
 
-            Select Case Combo6.SelectedIndex
-
-                Case 3
-                    ' Table 3 takes its title suffix from the Combo6 on BerechnenButton, not from
-                    ' this form.
-                    GroupBox2.Text = "Tabelle - Vorfälligkeitsentschädigung - " & BerechnenButton.Combo6.Text
-                Case Else
-                    GroupBox2.Text = "Tabelle - " & Combo6.Text
-            End Select
             ' Two passes: with hiSt False the first call fills only the totals and skips the
             ' effective rate. The second call runs after ergebnisanzeige with hiSt True, so the
             ' rate is computed from the values current at that point.

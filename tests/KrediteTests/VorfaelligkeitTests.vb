@@ -129,14 +129,17 @@ Public Class VorfaelligkeitTests
         Ui.Run(Sub()
                    Kredit()
                    Dim z = G("fgzins"), st = G("fgstilg"), ge = G("fggebühr"), ra = G("fgrate"), au = G("fgAusz")
-                   au(1, 1) = "01.01.2020" : au(1, 2) = "60000"
-                   au(2, 1) = "01.03.2020" : au(2, 2) = "40000"
-                   ge(1, 1) = "01.01.2020" : ge(1, 2) = "Schätzung" : ge(1, 3) = "300" : ge(1, 4) = "Einmalig"
-                   ge(2, 1) = "01.02.2020" : ge(2, 2) = "Konto" : ge(2, 3) = "5" : ge(2, 4) = "3 vierteljährlich" : ge(2, 5) = True
+                   ' each table entered newest first, the cursor left in the second row's next cell
+                   au(2, 1) = "01.01.2020" : au(2, 2) = "60000"
+                   au(1, 1) = "01.03.2020" : au(1, 2) = "40000"
+                   ge(2, 1) = "01.01.2020" : ge(2, 2) = "Schätzung" : ge(2, 3) = "300" : ge(2, 4) = "Einmalig"
+                   ge(1, 1) = "01.02.2020" : ge(1, 2) = "Konto" : ge(1, 3) = "5" : ge(1, 4) = "3 vierteljährlich" : ge(1, 5) = True
                    st(1, 1) = "01.06.2020" : st(1, 2) = "5000" : st(1, 3) = "Einmalig" : st(1, 4) = "1" : st(1, 5) = True
-                   ra(1, 1) = "01.07.2020" : ra(1, 2) = "1000" : ra(1, 3) = "1 monatlich"
-                   ra(2, 1) = "01.01.2022" : ra(2, 2) = "0" : ra(2, 3) = "1 monatlich" : ra(2, 4) = True
+                   ra(2, 1) = "01.07.2020" : ra(2, 2) = "1000" : ra(2, 3) = "1 monatlich"
+                   ra(1, 1) = "01.01.2022" : ra(1, 2) = "0" : ra(1, 3) = "1 monatlich" : ra(1, 4) = True
+                   z(2, 1) = "01.10.2020" : z(2, 2) = "5"
                    z(1, 1) = "01.01.2021" : z(1, 2) = "4"
+                   For Each t In {au, ge, ra, z} : t.Row = 2 : t.Col = 2 : Next
                    F.RadioButton4.Checked = True
                    F.Zinsbindung.Value = 36
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
@@ -148,7 +151,9 @@ Public Class VorfaelligkeitTests
                    Assert.Equal(Cent(Plan("01.03.2020", "Auszahlung", 1)) + 40000, Cent(Plan("01.03.2020", "Auszahlung", 19)))
                    Assert.Equal(Cent(Plan("01.06.2020", "Rate", 19)) - 5000, Cent(Plan("01.06.2020", "Sondertilgung", 19)))
                    Assert.Equal(1000.0, Cent(Plan("01.07.2020", "Rate", 5)))
-                   ' 4 % from 2021: 30 days of interest on the balance after the January settlement
+                   Assert.Equal({"01.10.2020", "01.01.2021"}, {z(1, 1), z(2, 1)})
+                   ' 5 % from October, 4 % from 2021: 30 days of interest on the balance after the settlement before
+                   Assert.Equal(Cent(Cent(Plan("01.10.2020", "Zinsen", 19)) * 0.05 / 12), Cent(Plan("01.11.2020", "Zinsen", 15)))
                    Assert.Equal(Cent(Cent(Plan("01.01.2021", "Zinsen", 19)) * 0.04 / 12), Cent(Plan("01.02.2021", "Zinsen", 15)))
                    ' from 2022 only the interest is paid and the balance stays
                    Assert.Equal(Cent(Plan("01.06.2022", "Zinsen", 15)), Cent(Plan("01.06.2022", "Zinsen", 5)))
@@ -303,6 +308,7 @@ Public Class VorfaelligkeitTests
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
                    F.Combo6.SelectedIndex = 6
                    Assert.Equal(New Drawing.Point(6, 20), G("fgEfftableau").Location)
+                   Assert.Equal("Tabelle - " & F.Combo6.Text, F.GroupBox2.Text)
                    Assert.Equal(15000, G("fg").Left)
                    F.Combo6.SelectedIndex = 3
                    Assert.StartsWith("Sie müssen zuvor den Button ´Berechnen´", Ui.Seen.Single())
