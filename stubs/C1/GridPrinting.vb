@@ -38,7 +38,6 @@ Namespace C1.Win.C1FlexGrid
                     _doc = New PrintDocument()
                     AddHandler _doc.BeginPrint, AddressOf BeginPrint
                     AddHandler _doc.PrintPage, AddressOf PrintPage
-                    AddHandler _doc.QueryPageSettings, AddressOf QueryPageSettings
                 End If
                 Return _doc
             End Get
@@ -66,14 +65,22 @@ Namespace C1.Win.C1FlexGrid
         End Sub
 
         ''' <summary>Mono leaves a landscape page portrait-shaped (page bounds and preview image) while it
-        ''' turns the margins; under Mono such a page is described as a portrait page of landscape shape.</summary>
-        Private Sub QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs)
-            Dim ps As PageSettings = e.PageSettings
+        ''' turns the margins, and hands the page to the print system once per job: under Mono such a
+        ''' page is described to the whole job (print or preview) as a portrait page of landscape
+        ''' shape, and the caller's page settings come back after it.</summary>
+        Friend Sub Upright(ByVal job As Action)
+            Dim ps As PageSettings = PrintDocument.DefaultPageSettings
             If OnMono AndAlso ps.Landscape AndAlso ps.PaperSize.Width < ps.PaperSize.Height Then
                 Dim paper As PaperSize = ps.PaperSize
-                ps.Landscape = False
-                ps.PaperSize = New PaperSize(paper.PaperName, paper.Height, paper.Width)
+                PrintDocument.DefaultPageSettings = CType(ps.Clone(), PageSettings)
+                PrintDocument.DefaultPageSettings.Landscape = False
+                PrintDocument.DefaultPageSettings.PaperSize = New PaperSize(paper.PaperName, paper.Height, paper.Width)
             End If
+            Try
+                job()
+            Finally
+                PrintDocument.DefaultPageSettings = ps
+            End Try
         End Sub
 
         Private Sub PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
@@ -229,12 +236,14 @@ Namespace C1.Win.C1FlexGrid
                     If dlg.ShowDialog() <> DialogResult.OK Then Return
                 End Using
             End If
-            If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
-                p.PrintPreviewDialog.Document = doc
-                p.PrintPreviewDialog.ShowDialog()
-            Else
-                doc.Print()
-            End If
+            p.Upright(Sub()
+                          If (flags And PrintGridFlags.ShowPreviewDialog) <> 0 Then
+                              p.PrintPreviewDialog.Document = doc
+                              p.PrintPreviewDialog.ShowDialog()
+                          Else
+                              doc.Print()
+                          End If
+                      End Sub)
         End Sub
 
         ''' <summary>The cells row1..row2, col1..col2 with the fixed rows and columns before them,

@@ -349,9 +349,10 @@ Partial Public Class KreditrechnerBTests
 
     <Fact>
     Public Sub Drucken_PlanPreviewOrPrint_EffectiveRateAndPresentValue_AndTheMenuItem()
+        Dim vorher = Ui.PdfDrucke()
         Run(Sub() MitEinstellungen(Sub()
                                        Module1.fgVW(15, 1) = "1" : Module1.fgVW(2, 1) = "Bank Müller"
-                                       Loan(24)
+                                       Loan(60)
                                        f.Bezeichnung.Text = "Haus"
                                        Rechnen()
                                        Dim wahl = 0, gesehen As New List(Of String), gedruckt = 0
@@ -377,13 +378,15 @@ Partial Public Class KreditrechnerBTests
                                        Next
                                        f.DruckenToolStripMenuItem1.PerformClick()
                                        Assert.Equal({"Seite einrichten", "Plan", "Effektivzins", "Barwert", "Seite einrichten"}, gesehen)
-                                       Assert.Equal(2, gedruckt)
+                                       Assert.Equal(6, gedruckt)
                                        Assert.Equal("Annuitätendarlehen Haus", Kopf(f.fgS))
                                        Assert.Equal(vbLf & vbLf & "Bank Müller" & vbLf & Format(Today, "d") & vbTab & vbTab & "Seite {0} / {1}", Module1.Fußzeile)
                                        Assert.Matches("^Effektivzinssatz  Annuitätendarlehen Haus 6,1\d* %$", Kopf(Tableau("fgefftableau")))
                                        Assert.StartsWith("Barwert  Annuitätendarlehen Haus bei 10% =", Kopf(Tableau("fgBarwerttableau")))
                                        Assert.Equal("", f.TTs.Text)
                                    End Sub))
+        ' every page of both prints upright in landscape, as the printer received it
+        Assert.Equal({"841x594 841x594 841x594", "841x594 841x594 841x594"}, Ui.Druckseiten(vorher, 2))
     End Sub
 
     <Fact>

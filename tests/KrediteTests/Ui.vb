@@ -157,6 +157,37 @@ Public Module Ui
         Return Click("^Yes$", Function() Shown("^OK$")) AndAlso Click("^OK$", Function() Shown(mainWindow))
     End Function
 
+    ''' <summary>The PDF files of the PDF printer (cups-pdf, see .ci/run): it writes each job to ~/PDF.</summary>
+    Public Function PdfDrucke() As String()
+        Dim ordner = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+        Return If(Directory.Exists(ordner), Directory.GetFiles(ordner, "*.pdf"), {})
+    End Function
+
+    ''' <summary>
+    ''' The pages of each print job the PDF printer writes after the files in vorher, in job order
+    ''' and waited for: per job the "width x height" of every page in points, "gedreht" where the
+    ''' page or what it draws is turned.
+    ''' </summary>
+    Public Function Druckseiten(vorher As String(), jobs As Integer) As List(Of String)
+        For i = 1 To 300
+            Dim neu = PdfDrucke().Except(vorher).OrderBy(Function(d) CInt(Text.RegularExpressions.Regex.Match(d, "(\d+)\.pdf$").Groups(1).Value)).ToList()
+            Try
+                If neu.Count >= jobs Then Return neu.Select(Function(d) String.Join(" ", PdfSharp.Pdf.IO.PdfReader.Open(d, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import).Pages.Cast(Of PdfSharp.Pdf.PdfPage).
+                                                            Select(Function(s) CInt(s.MediaBox.Width) & "x" & CInt(s.MediaBox.Height) & If(Gedreht(s), " gedreht", "")))).ToList()
+            Catch
+                ' a job still being written
+            End Try
+            Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Whether a page is turned, or turns what it draws (a "cm" matrix that rotates).</summary>
+    Private Function Gedreht(seite As PdfSharp.Pdf.PdfPage) As Boolean
+        Return seite.Rotate <> 0 OrElse PdfSharp.Pdf.Content.ContentReader.ReadContent(seite).OfType(Of PdfSharp.Pdf.Content.Objects.COperator).
+            Any(Function(o) o.OpCode.Name = "cm" AndAlso (CObj(o.Operands(1)).Value <> 0 OrElse CObj(o.Operands(2)).Value <> 0))
+    End Function
+
     ''' <summary>Runs xdotool and gives its first line of output.</summary>
     Public Function Xdo(args As String) As String
         Thread.Sleep(300)

@@ -543,8 +543,11 @@ Public Class VorfaelligkeitTests
 
     <Fact>
     Public Sub Drucken_TableAndResult_PreviewAndDirect_WithHeaderAndFooter()
+        Dim vorher = Ui.PdfDrucke()
         Ui.Run(Sub()
-                   Fest()
+                   Kredit()
+                   F.RadioButton4.Checked = True
+                   F.Zinsbindung.Value = 24
                    F.Bezeichnung.Text = "Haus"
                    Rechne("rb1", Sub(b) b.Combo1.SelectedIndex = 1)
                    Dim gedruckt As New List(Of String), dialoge As New List(Of String), direkt = False
@@ -559,17 +562,19 @@ Public Class VorfaelligkeitTests
                                      If v IsNot Nothing Then d.Close() Else Ui.Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                  End Sub
                    F.p.PerformButtonClick()
-                   Assert.Equal(vbLf & "Festdarlehen Haus", Module1.Kopfzeile)
+                   Assert.Equal(vbLf & "Annuitätendarlehen Haus", Module1.Kopfzeile)
                    Assert.EndsWith(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d") & vbTab & vbTab & "Seite {0} / {1}", Module1.Fußzeile)
                    F.TabelleDirektdruckToolStripMenuItem.PerformClick()
                    F.ErgebnisVorschauToolStripMenuItem.PerformClick()
                    F.ERgebnisDirektdruckToolStripMenuItem.PerformClick()
                    F.DruckenToolStripMenuItem1.PerformClick()
                    Assert.Equal({"Vorschau fg", "Seite einrichten", "Vorschau fgErgebnisKurz", "Seite einrichten", "Seite einrichten"}, dialoge)
-                   Assert.Equal({"fg quer", "fgErgebnisKurz hoch", "fgErgebnisKurz hoch"}, gedruckt)
+                   Assert.Equal({"fg quer", "fg quer", "fg quer", "fgErgebnisKurz hoch", "fgErgebnisKurz hoch"}, gedruckt)
                    Assert.Empty(Ui.Seen)
                    Assert.NotEqual(Module1.fehlertext, F.TTs.Text)
                End Sub)
+        ' every page of the table upright in landscape, as the printer received it
+        Assert.Equal({"841x594 841x594 841x594", "594x841", "594x841"}, Ui.Druckseiten(vorher, 3))
     End Sub
 
     <Fact>
