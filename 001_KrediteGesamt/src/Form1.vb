@@ -15,24 +15,23 @@ Public Class Form1
     ''' The button and the menu item start the same program, so a rename must change both.
     ''' </summary>
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click
-        ' The name is relative, so it is looked up from the working directory, not the program
-        ' folder used for the help files.
-        System.Diagnostics.Process.Start("KreditrechnerB.exe")
+        ' Built from the program folder, as the help files are, so it is found whatever the working directory.
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "KreditrechnerB.exe"))
     End Sub
 
     Private Sub EndkapitalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles EndkapitalToolStripMenuItem1.Click
-        System.Diagnostics.Process.Start("KreditrechnerB.exe")
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "KreditrechnerB.exe"))
     End Sub
 
     ''' <summary>
     ''' Kept in step with the menu item below.
     ''' </summary>
     Private Sub Button12_Click(sender As Object, e As EventArgs) Handles Button12.Click
-        System.Diagnostics.Process.Start("Vorfälligkeit.exe")
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Vorfälligkeit.exe"))
     End Sub
 
     Private Sub AnfangskapitalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnfangskapitalToolStripMenuItem.Click
-        System.Diagnostics.Process.Start("Vorfälligkeit.exe")
+        System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Vorfälligkeit.exe"))
     End Sub
 
     Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
