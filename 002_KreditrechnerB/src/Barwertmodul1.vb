@@ -562,7 +562,7 @@ Module Barwertmodul1
                 fg2(i, 4) = j
                 fg2(i, 5) = z
                 fg2(i, 6) = faktor12
-                fg2(i, 7) = fg(i, 4) * 1 / faktor12
+                fg2(i, 7) = fg(i, 4) * faktor12
                 fg2(i, 8) = Vendwert
             End If
 

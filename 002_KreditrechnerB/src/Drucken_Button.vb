@@ -42,10 +42,22 @@ Public Class Drucken_Button
         Close()
     End Sub
 
+    Private mitOK As Boolean
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.Cursor = Cursors.WaitCursor
         Aktion()
+        mitOK = True
         Close()
+    End Sub
+
+    ''' <summary>
+    ''' Closing the window any other way than with OK (e.g. its title-bar button) cancels like
+    ''' Abbrechen.
+    ''' </summary>
+    Private Sub DruckenForm_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If Not mitOK Then DruckenAktion = 0
+        mitOK = False
     End Sub
 
 End Class

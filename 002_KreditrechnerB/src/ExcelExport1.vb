@@ -17,6 +17,9 @@ Module ExcelExport1
 				fg.SaveExcel(Speicherort & ".xls", C1.Win.C1FlexGrid.FileFlags.SaveMergedRanges)
 			Catch
 				'30.08.2008
+				' Only a file already there (e.g. open in Excel) is retried under a new name; any
+				' other failure ends the export with the header row fixed again.
+				If Not IO.File.Exists(Speicherort & ".xls") Then fg.Rows.Fixed = 1 : Throw
 				Fehler = True
 				i += 1
 				' On failure retries as Excel_Speicherort_1, _2 and so on, built from the global,

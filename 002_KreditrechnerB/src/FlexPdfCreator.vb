@@ -38,6 +38,7 @@ Public Class FlexPdfCreator
                     End If
 
                 Next
+                c0 = c + 1
 
             End If
         Next c
@@ -79,13 +80,15 @@ Public Class FlexPdfCreator
             For n = 0 To _images.Count - 1
                 DrawPageImage(pdf, n)
             Next n
-            ' Save failures retry with numbered names, as in the Excel export; each saved file is
-            ' opened at once.
+            ' A save that fails on a file already there (e.g. open in a viewer) retries with
+            ' numbered names, as in the Excel export; any other failure goes to the Catch below.
+            ' The saved file is then opened.
             Do
                 Try
                     Fehler = False
                     pdf.Save(Speicherort & ".pdf")
                 Catch ex As Exception
+                    If Not IO.File.Exists(Speicherort & ".pdf") Then Throw
                     Fehler = True
                     i += 1
                     Speicherort = Excel_Speicherort & "_" & i

@@ -180,7 +180,7 @@ Partial Public Class Form1
                             ' Rounds up to the next multiple of rundbetrag. The middle and last
                             ' instalments use it and the first one absorbs the remainder. For
                             ' example, 938.75 with step 10 gives 940, and 11265 - 11 * 940 = 925.
-                            senden = rundbetrag * (Fix(Laufrate / rundbetrag) + 1)
+                            senden = rundbetrag * Math.Ceiling(Laufrate / rundbetrag)
                             neuMonatsrate = senden
                             unterschreitung = senden
                             gewunender = letzrate - ((RAnzahl.Value - 1) * senden)
@@ -213,7 +213,7 @@ Partial Public Class Form1
                         ' Here the first and middle instalments get the rounded amount and the
                         ' last one absorbs the remainder.
                         If Laufrate <> Fix(Laufrate) Or combo10.SelectedIndex <> 0 Then
-                            senden = rundbetrag * (Fix(Laufrate / rundbetrag) + 1)
+                            senden = rundbetrag * Math.Ceiling(Laufrate / rundbetrag)
                             gewunender = senden
                             neuMonatsrate = senden
                             unterschreitung = letzrate - ((RAnzahl.Value - 1) * senden)
@@ -337,20 +337,20 @@ Partial Public Class Form1
                 End Select
 
                 raterf = 0
-                ' Each row adds the number in the first two characters of column 3 (1 for "Ei" or
-                ' blank) times column 4.
+                ' Each row the schedule below takes adds its number of instalments: 1 for "Ei" or
+                ' a blank type, else column 4.
                 For i = 1 To fgRKredit.Rows.Count - 1
-                    If Len(fgRKredit(i, 3)) > 0 Then
+                    If Len(fgRKredit(i, 2)) > 0 And IsDate(fgRKredit(i, 1)) Then
                         erfa = Trim(Mid(CStr(fgRKredit(i, 3)), 1, 2))
                         If erfa = "Ei" Or erfa = "" Then
                             ausw = 1
                         Else
-                            ' A prefix that is not numeric makes CInt throw, which ends in the
+                            ' A count that is not numeric makes CInt throw, which ends in the
                             ' Catch below.
-                            ausw = CInt(Trim(Mid(CStr(fgRKredit(i, 3)), 1, 2)))
+                            ausw = CInt(fgRKredit(i, 4))
                         End If
                         Test = (fgRKredit(i, 3))
-                        raterf = raterf + ausw * fgRKredit(i, 4)
+                        raterf = raterf + ausw
                     End If
                 Next i
 

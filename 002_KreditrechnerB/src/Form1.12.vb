@@ -306,6 +306,7 @@ Partial Public Class Form1
                 And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" And e.KeyChar <> "8" _
                 And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(8) Then
                     e.Handled = True
+                    e.KeyChar = ""
 
                 ElseIf e.KeyChar = "," Then
                     ' A comma is refused as the first character and when the text entered so far

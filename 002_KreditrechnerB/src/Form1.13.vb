@@ -5,25 +5,26 @@ Partial Public Class Form1
 
     Private Sub fgzins_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgzins.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col <> 1 Then Exit Sub
+        ' The changed cell is checked, wherever the cursor is; row 0 holds the headers.
+        If e.Col <> 1 Or e.Row = 0 Then Exit Sub
         Try
-            If Len(fgzins.Item(fgzins.Row, fgzins.Col)) > 0 Then
-                loctoParseExact = DateTime.ParseExact(fgzins.Item(fgzins.Row, fgzins.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+            If Len(fgzins.Item(e.Row, e.Col)) > 0 Then
+                loctoParseExact = DateTime.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
                 ' Writing the parsed value back changes the cell again, so the text produced by
                 ' CStr must itself parse with one of the zulässig formats, or a later parse clears
                 ' the cell. The Len check lets an emptied cell pass without a parse, and its
                 ' colour and status text stay unchanged.
-                fgzins.Item(fgzins.Row, fgzins.Col) = CStr(loctoParseExact)
+                fgzins.Item(e.Row, e.Col) = CStr(loctoParseExact)
                 TTs.Text = ""
                 TTs.BackColor = Color.Empty
-                Dim range As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(fgzins.Row, fgzins.Col, fgzins.Row, fgzins.Col)
+                Dim range As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 range.Style = fgzins.Styles("white")
             End If
         Catch
-            fgzins.Item(fgzins.Row, e.Col) = ""
+            fgzins.Item(e.Row, e.Col) = ""
             TTs.BackColor = Color.FromArgb(255, 160, 122)
             TTs.Text = "Das eingegebene Datum war fehlerhaft"
-            Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(fgzins.Row, e.Col, fgzins.Row, e.Col)
+            Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
             rangexx.Style = fgzins.Styles("red")
         End Try
     End Sub
@@ -97,6 +98,7 @@ Partial Public Class Form1
                 ' separator instead of '.'.
                 If (e.KeyChar = ","c Or e.KeyChar = "0"c Or e.KeyChar = "1"c Or e.KeyChar = "2"c Or e.KeyChar = "3"c Or e.KeyChar = "4"c Or e.KeyChar = "5"c Or e.KeyChar = "6"c Or e.KeyChar = "7"c Or e.KeyChar = "8"c Or e.KeyChar = "9"c Or e.KeyChar = ChrW(127) Or e.KeyChar = ChrW(8)) = False Then
                     e.Handled = True
+                    e.KeyChar = Nothing
                 ElseIf e.KeyChar = ","c Then
                     ' A comma is refused as the first typed character and also when the buffer
                     ' already holds one, so at most one decimal comma is typed per cell edit.
@@ -131,8 +133,8 @@ Partial Public Class Form1
                 ausblenden()
                 datenänderung = True
             End If
-            ' Runs for every key, including ones already marked handled, so the buffer records
-            ' each keystroke that reaches this point.
+            ' Runs for every key, including ones already marked handled; the refused ones are
+            ' blanked, so the buffer records only the keys that reach the cell.
             zahl(inhalt, e.KeyChar)
         Catch
             TTs.Text = fehlertext
@@ -146,21 +148,21 @@ Partial Public Class Form1
         ' While EditorAn is False, neither the date check nor the Einmalig handling runs for this
         ' grid.
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
-                If Len(fgstilg.Item(fgstilg.Row, fgstilg.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fgstilg.Item(fgstilg.Row, fgstilg.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgstilg.Item(fgstilg.Row, fgstilg.Col) = CStr(loctoParseExact)
+                If Len(fgstilg.Item(e.Row, e.Col)) > 0 Then
+                    loctoParseExact = DateTime.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgstilg.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim range As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(fgstilg.Row, fgstilg.Col, fgstilg.Row, fgstilg.Col)
+                    Dim range As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     range.Style = fgstilg.Styles("white")
                 End If
             Catch
-                fgstilg.Item(fgstilg.Row, e.Col) = ""
+                fgstilg.Item(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(fgstilg.Row, e.Col, fgstilg.Row, e.Col)
+                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 rangexx.Style = fgstilg.Styles("red")
             End Try
         ElseIf e.Col = 3 Then
@@ -217,6 +219,7 @@ Partial Public Class Form1
             ElseIf e.Col = 3 Then
                 If (e.KeyChar = ","c Or e.KeyChar = "0"c Or e.KeyChar = "1"c Or e.KeyChar = "2"c Or e.KeyChar = "3"c Or e.KeyChar = "4"c Or e.KeyChar = "5"c Or e.KeyChar = "6"c Or e.KeyChar = "7"c Or e.KeyChar = "8"c Or e.KeyChar = "9"c Or e.KeyChar = ChrW(127) Or e.KeyChar = ChrW(8)) = False Then
                     e.Handled = True
+                    e.KeyChar = Nothing
 
                 ElseIf e.KeyChar = ","c Then
                     p = Len(inhalt)  'Sonderzeichen
@@ -249,21 +252,21 @@ Partial Public Class Form1
     End Sub
     Private Sub fggebühr_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fggebühr.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
-                If Len(fggebühr.Item(fggebühr.Row, fggebühr.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fggebühr.Item(fggebühr.Row, fggebühr.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fggebühr.Item(fggebühr.Row, fggebühr.Col) = CStr(loctoParseExact)
+                If Len(fggebühr.Item(e.Row, e.Col)) > 0 Then
+                    loctoParseExact = DateTime.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fggebühr.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim range As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(fggebühr.Row, fggebühr.Col, fggebühr.Row, fggebühr.Col)
+                    Dim range As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     range.Style = fggebühr.Styles("white")
                 End If
             Catch
-                fggebühr.Item(fggebühr.Row, e.Col) = ""
+                fggebühr.Item(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(fggebühr.Row, e.Col, fggebühr.Row, e.Col)
+                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 rangexx.Style = fggebühr.Styles("red")
             End Try
         End If
@@ -313,6 +316,7 @@ Partial Public Class Form1
             ElseIf e.Col = 2 Then
                 If (e.KeyChar = ","c Or e.KeyChar = "0"c Or e.KeyChar = "1"c Or e.KeyChar = "2"c Or e.KeyChar = "3"c Or e.KeyChar = "4"c Or e.KeyChar = "5"c Or e.KeyChar = "6"c Or e.KeyChar = "7"c Or e.KeyChar = "8"c Or e.KeyChar = "9"c Or e.KeyChar = ChrW(127) Or e.KeyChar = ChrW(8)) = False Then
                     e.Handled = True
+                    e.KeyChar = Nothing
                 ElseIf e.KeyChar = ","c Then
                     p = Len(inhalt)  'Sonderzeichen
                     If p = 0 Then
@@ -340,9 +344,9 @@ Partial Public Class Form1
     End Sub
     ''' <summary>
     ''' Keeps a shadow copy of what was typed into the current cell. Backspace (8) drops the last
-    ''' character and any other key is appended. It only sees keystrokes made since the buffer was
-    ''' last reset, never text already in the cell, so the comma checks go by this buffer and not by
-    ''' the cell value.
+    ''' character, a refused key (blanked to Chr(0)) is left out and any other key is appended. It
+    ''' only sees keystrokes made since the buffer was last reset, never text already in the cell,
+    ''' so the comma checks go by this buffer and not by the cell value.
     ''' </summary>
     Private Sub zahl(ByRef inhalt As String, e As String)
         ' wenn Backspace zurück Zeichen löschen sonst anhängen
@@ -350,7 +354,7 @@ Partial Public Class Form1
             If Len(inhalt) > 0 Then
                 inhalt = inhalt.Substring(0, Len(inhalt) - 1)
             End If
-        Else
+        ElseIf Asc(e) <> 0 Then
             inhalt = inhalt + e
         End If
     End Sub
@@ -359,21 +363,21 @@ Partial Public Class Form1
     End Sub
     Private Sub fgrate_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgrate.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
-                If Len(fgrate.Item(fgrate.Row, fgrate.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fgrate.Item(fgrate.Row, fgrate.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgrate.Item(fgrate.Row, fgrate.Col) = CStr(loctoParseExact)
+                If Len(fgrate.Item(e.Row, e.Col)) > 0 Then
+                    loctoParseExact = DateTime.ParseExact(fgrate.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgrate.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim range As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(fgrate.Row, fgrate.Col, fgrate.Row, fgrate.Col)
+                    Dim range As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     range.Style = fgrate.Styles("white")
                 End If
             Catch
-                fgrate.Item(fgrate.Row, e.Col) = ""
+                fgrate.Item(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(fgrate.Row, e.Col, fgrate.Row, e.Col)
+                Dim rangexx As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 rangexx.Style = fgrate.Styles("red")
             End Try
         End If

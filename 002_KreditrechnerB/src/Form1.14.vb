@@ -25,6 +25,7 @@ Partial Public Class Form1
                 ' marked handled.
                 If e.KeyChar <> "," And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(Keys.Back) Then
                         e.Handled = True
+                        e.KeyChar = Chr(0)
                     ElseIf e.KeyChar = "," Then
                         ' A comma may not be the first character of an amount.
                         If Len(inhalt) = 0 Then
@@ -66,33 +67,33 @@ Partial Public Class Form1
 
     Private Sub fgAusz_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgAusz.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
-                If Len(fgAusz(fgAusz.Row, fgAusz.Col)) > 0 Then
+                If Len(fgAusz(e.Row, e.Col)) > 0 Then
 
 
                     ' ParseExact accepts only the patterns in zulässig under the current culture,
                     ' and DateTimeStyles.None rejects leading or trailing spaces. Any mismatch
                     ' throws and ends up in the Catch below.
-                    loctoParseExact = DateTime.ParseExact(fgAusz(fgAusz.Row, fgAusz.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    loctoParseExact = DateTime.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
                     ' The cell is rewritten through CStr, which gives the culture's short date and
                     ' drops a midnight time part. If this assignment raises CellChanged again, the
                     ' new text has to match a zulässig pattern too, or it would be cleared.
-                    fgAusz(fgAusz.Row, fgAusz.Col) = CStr(loctoParseExact)
+                    fgAusz(e.Row, e.Col) = CStr(loctoParseExact)
 
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim rg = fgAusz.GetCellRange(fgAusz.Row, fgAusz.Col, fgAusz.Row, fgAusz.Col)
+                    Dim rg = fgAusz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     rg.Style = fgAusz.Styles("white")
                 End If
             Catch
                 ' A date that fails to parse is wiped rather than kept. The status bar turns
                 ' salmon with the error message, and the cell gets the "red" style until a valid
                 ' date sets it back to "white".
-                fgAusz(fgAusz.Row, e.Col) = ""
+                fgAusz(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim rg = fgAusz.GetCellRange(fgAusz.Row, e.Col, fgAusz.Row, e.Col)
+                Dim rg = fgAusz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 rg.Style = fgAusz.Styles("red")
 
             End Try
@@ -154,6 +155,7 @@ Partial Public Class Form1
             ElseIf e.Col = 2 Then
                 If e.KeyChar <> "," And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(Keys.Back) Then
                         e.Handled = True
+                        e.KeyChar = Chr(0)
                     ElseIf e.KeyChar = "," Then
                         If Len(inhalt) = 0 Then
                             e.Handled = True
@@ -198,23 +200,23 @@ Partial Public Class Form1
     Private Sub fgLVSzcellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgLVSz.CellChanged
         ' Date checks and the Einmalig rule run only while EditorAn is True.
         If EditorAn = True Then
-            If e.Col = 1 Then
+            If e.Col = 1 And e.Row > 0 Then
                 Try
-                    If Len(fgLVSz(fgLVSz.Row, fgLVSz.Col)) > 0 Then
+                    If Len(fgLVSz(e.Row, e.Col)) > 0 Then
 
-                        loctoParseExact = DateTime.ParseExact(fgLVSz(fgLVSz.Row, fgLVSz.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                        fgLVSz(fgLVSz.Row, fgLVSz.Col) = CStr(loctoParseExact)
+                        loctoParseExact = DateTime.ParseExact(fgLVSz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                        fgLVSz(e.Row, e.Col) = CStr(loctoParseExact)
 
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
-                        Dim rg = fgLVSz.GetCellRange(fgLVSz.Row, fgLVSz.Col, fgLVSz.Row, fgLVSz.Col)
+                        Dim rg = fgLVSz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                         rg.Style = fgLVSz.Styles("white")
                     End If
                 Catch
-                    fgLVSz(fgLVSz.Row, e.Col) = ""
+                    fgLVSz(e.Row, e.Col) = ""
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
                     TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                    Dim rg = fgLVSz.GetCellRange(fgLVSz.Row, e.Col, fgLVSz.Row, e.Col)
+                    Dim rg = fgLVSz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     rg.Style = fgLVSz.Styles("red")
 
                 End Try
@@ -275,6 +277,7 @@ Partial Public Class Form1
             ElseIf e.Col = 2 Then
                 If e.KeyChar <> "," And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(Keys.Back) Then
                         e.Handled = True
+                        e.KeyChar = Chr(0)
                     ElseIf e.KeyChar = "," Then
                         If Len(inhalt) = 0 Then
                             e.Handled = True
@@ -316,23 +319,23 @@ Partial Public Class Form1
     End Sub
     Private Sub fgInvZcellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgInvZ.CellChanged
         If EditorAn = True Then
-            If e.Col = 1 Then
+            If e.Col = 1 And e.Row > 0 Then
                 Try
-                    If Len(fgInvZ(fgInvZ.Row, fgInvZ.Col)) > 0 Then
+                    If Len(fgInvZ(e.Row, e.Col)) > 0 Then
 
-                        loctoParseExact = DateTime.ParseExact(fgInvZ(fgInvZ.Row, fgInvZ.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                        fgInvZ(fgInvZ.Row, fgInvZ.Col) = CStr(loctoParseExact)
+                        loctoParseExact = DateTime.ParseExact(fgInvZ(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                        fgInvZ(e.Row, e.Col) = CStr(loctoParseExact)
 
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
-                        Dim rg = fgInvZ.GetCellRange(fgInvZ.Row, fgInvZ.Col, fgInvZ.Row, fgInvZ.Col)
+                        Dim rg = fgInvZ.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                         rg.Style = fgInvZ.Styles("white")
                     End If
                 Catch
-                    fgInvZ(fgInvZ.Row, e.Col) = ""
+                    fgInvZ(e.Row, e.Col) = ""
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
                     TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                    Dim rg = fgInvZ.GetCellRange(fgInvZ.Row, e.Col, fgInvZ.Row, e.Col)
+                    Dim rg = fgInvZ.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     rg.Style = fgInvZ.Styles("red")
 
                 End Try
@@ -395,6 +398,7 @@ Partial Public Class Form1
             ElseIf e.Col = 2 Then
                 If e.KeyChar <> "," And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(Keys.Back) Then
                         e.Handled = True
+                        e.KeyChar = Chr(0)
                     ElseIf e.KeyChar = "," Then
                         If Len(inhalt) = 0 Then
                             e.Handled = True

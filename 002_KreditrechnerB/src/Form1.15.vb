@@ -13,31 +13,31 @@ Partial Public Class Form1
     Private Sub fgInvEcellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgInvE.CellChanged
         If EditorAn = False Then Exit Sub
 
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
-                If Len(fgInvE.Item(fgInvE.Row, fgInvE.Col)) > 0 Then
+                If Len(fgInvE.Item(e.Row, e.Col)) > 0 Then
                     ' Same check as the remaining-loan table: exact formats only, then the cell is
                     ' rewritten in the culture's default form.
-                    loctoParseExact = DateTime.ParseExact(fgInvE.Item(fgInvE.Row, fgInvE.Col), _
+                    loctoParseExact = DateTime.ParseExact(fgInvE.Item(e.Row, e.Col), _
                     zulässig, _
                     CultureInfo.CurrentCulture, _
                     DateTimeStyles.None)
-                    fgInvE.Item(fgInvE.Row, fgInvE.Col) = CStr(loctoParseExact)
+                    fgInvE.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim c As C1.Win.C1FlexGrid.CellRange = fgInvE.GetCellRange(fgInvE.Row, fgInvE.Col, fgInvE.Row, fgInvE.Col)
+                    Dim c As C1.Win.C1FlexGrid.CellRange = fgInvE.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     c.Style = fgInvE.Styles("white")
                 End If
 
             Catch
                 ' A rejected date is removed, not kept, so later steps never see an unparsable
                 ' value in column 1.
-                fgInvE.Item(fgInvE.Row, e.Col) = ""
+                fgInvE.Item(e.Row, e.Col) = ""
 
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
 
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim c As C1.Win.C1FlexGrid.CellRange = fgInvE.GetCellRange(fgInvE.Row, e.Col, fgInvE.Row, e.Col)
+                Dim c As C1.Win.C1FlexGrid.CellRange = fgInvE.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 c.Style = fgInvE.Styles("red")
 
 
@@ -103,6 +103,7 @@ Partial Public Class Form1
             ElseIf e.Col = 2 Then
                 If Not (e.KeyChar = "," Or e.KeyChar = "0" Or e.KeyChar = "1" Or e.KeyChar = "2" Or e.KeyChar = "3" Or e.KeyChar = "4" Or e.KeyChar = "5" Or e.KeyChar = "6" Or e.KeyChar = "7" Or e.KeyChar = "8" Or e.KeyChar = "9" Or e.KeyChar = Chr(127) Or e.KeyChar = Chr(8)) Then
                     e.Handled = True
+                    e.KeyChar = Chr(0)
                 ElseIf e.KeyChar = "," Then
                     If Len(inhalt) = 0 Then
                         e.Handled = True
@@ -188,32 +189,32 @@ Partial Public Class Form1
     Private Sub fgRKredit_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgRKredit.CellChanged
         ' Date checks and the one-off rule only run while EditorAn is set.
         If EditorAn Then
-            If e.Col = 1 Then
+            If e.Col = 1 And e.Row > 0 Then
                 Try
-                    If Len(fgRKredit.Item(fgRKredit.Row, fgRKredit.Col)) > 0 Then
+                    If Len(fgRKredit.Item(e.Row, e.Col)) > 0 Then
                         ' Input must match one of the formats in zulässig under the current
                         ' culture. Anything else goes to the Catch, which empties the cell and
                         ' marks it red.
-                        loctoParseExact = DateTime.ParseExact(fgRKredit.Item(fgRKredit.Row, fgRKredit.Col), _
+                        loctoParseExact = DateTime.ParseExact(fgRKredit.Item(e.Row, e.Col), _
                         zulässig, _
                         CultureInfo.CurrentCulture, _
                         DateTimeStyles.None)
                         ' The cell is rewritten in the culture's default date form, so every
                         ' stored date has one layout for sorting and IsDate.
-                        fgRKredit.Item(fgRKredit.Row, fgRKredit.Col) = CStr(loctoParseExact)
+                        fgRKredit.Item(e.Row, e.Col) = CStr(loctoParseExact)
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
-                        Dim c As C1.Win.C1FlexGrid.CellRange = fgRKredit.GetCellRange(fgRKredit.Row, fgRKredit.Col, fgRKredit.Row, fgRKredit.Col)
+                        Dim c As C1.Win.C1FlexGrid.CellRange = fgRKredit.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                         c.Style = fgRKredit.Styles("white")
                     End If
 
                 Catch
-                    fgRKredit.Item(fgRKredit.Row, e.Col) = ""
+                    fgRKredit.Item(e.Row, e.Col) = ""
 
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
 
                     TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                    Dim c As C1.Win.C1FlexGrid.CellRange = fgRKredit.GetCellRange(fgRKredit.Row, e.Col, fgRKredit.Row, e.Col)
+                    Dim c As C1.Win.C1FlexGrid.CellRange = fgRKredit.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     c.Style = fgRKredit.Styles("red")
                 End Try
 

@@ -239,11 +239,14 @@ Partial Public Class Form1
             Tabzeigen(TabArt)
             treefarbe()
 
-            ' With no file name there is nothing to reload for the new slot.
-            If datenänderungAussetzen = False Then
+            ' With no file name there is nothing to reload for the new slot. A group header or the
+            ' same slot is no new slot, so what was entered stays. The flag holds for this switch
+            ' only.
+            If datenänderungAussetzen = False And nav <> KNr Then
                 If OpenFileDialog1.FileName <> "" Then öffnen()
 
             End If
+            datenänderungAussetzen = False
 
         Catch
             ' Any error in the switch only shows fehlertext in the status bar.

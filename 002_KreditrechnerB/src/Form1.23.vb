@@ -234,6 +234,7 @@ Partial Public Class Form1
                 ' sets the text alone.
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = fehlertext
+                Cursor = Cursors.Default
             End Try
 
         Catch

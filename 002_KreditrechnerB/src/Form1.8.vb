@@ -58,8 +58,10 @@ Partial Public Class Form1
                 rechnenHaupt()
                 Ko2 = fg(fg.Rows.Count - 1, 19) - RSchuld.Value
                 B2 = Betrag
-                ' Stops once two successive instalments differ by at most 0.01.
+                ' Stops once two successive instalments differ by at most 0.01, or when two runs
+                ' leave the same deviation: then the instalment does not move the residual debt.
                 Do
+                    If Ko2 = Ko1 Then Exit Do 'division durch 0 verhindern
                     ' Secant step: the next instalment is where the line through the last two
                     ' (instalment, deviation) pairs reaches zero deviation. Only the two newest
                     ' pairs are kept.

@@ -326,13 +326,16 @@ Module Module2
 
             If rucksprung = True Then ultimodatum(FA)
 
-            ' This routine has no row limit, so the series ends only when a generated date passes
-            ' Enddatum.
+            ' With an end date the series ends when a generated date passes it; without one, after
+            ' ana times Stufen rows, as in KreditZahlungsreihe.
             If IsDate(Enddatum) Then
                 If FA > CDate(Enddatum) Then
                     fg.Rows.Count = zeile + startzeile
                     Exit Sub
                 End If
+            ElseIf zeile > ana * Stufen Then
+                fg.Rows.Count = zeile + startzeile
+                Exit Sub
             End If
 
             fg.Item(zeile + startzeile, 0) = Tilgungsaussetzung
@@ -1061,7 +1064,7 @@ sprung2:
         End
 
     End Sub
-    Public Sub Datumwandler(ByVal Tag As String, ByVal Monat As String, ByVal Jahr As String, ByVal Datum As String)
+    Public Sub Datumwandler(ByVal Tag As String, ByVal Monat As String, ByVal Jahr As String, ByRef Datum As String)
         Dim tagl As String
         If Len(Trim(Tag)) = 1 Then
             tagl = "0" & Trim(Tag)
@@ -1136,7 +1139,11 @@ sprung2:
                             .Item(i, 12) = .Item(i - 1, 12) + .Item(i, 5)
                             .Item(i, 13) = .Item(i, 1)
 
-                            ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                            If i < .Rows.Count - 1 Then
+                                ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                            Else
+                                .Item(i, 14) = 0
+                            End If
 
                             .Item(i, 16) = .Item(i, 13)
                             ' Interest is rate% times 30/360 days times balance divided by 360.
@@ -1168,7 +1175,11 @@ sprung2:
                         .Item(i, 13) = .Item(i, 1) - .Item(i, 11)
                         runden(.Item(i, 13), 2)
 
-                        ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                        If i < .Rows.Count - 1 Then
+                            ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                        Else
+                            .Item(i, 14) = 0
+                        End If
 
                         .Item(i, 16) = .Item(i, 13)
                         .Item(i, 17) = ((.Item(i, 9) / 100) * .Item(i, 14)) / 360 * .Item(i, 16)
@@ -1382,7 +1393,11 @@ sprung2:
                             .Item(i, 12) = .Item(i - 1, 12) + .Item(i, 5)
                             .Item(i, 13) = .Item(i, 1)
 
-                            ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                            If i < .Rows.Count - 1 Then
+                                ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                            Else
+                                .Item(i, 14) = 0
+                            End If
 
                             .Item(i, 16) = .Item(i, 13)
                             ' This uses the same 30/360 interest formula. Column 14 holds the days
@@ -1409,7 +1424,11 @@ sprung2:
                         .Item(i, 13) = .Item(i, 1) - .Item(i, 11)
                         runden(.Item(i, 13), 2)
 
-                        ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                        If i < .Rows.Count - 1 Then
+                            ZinstagePANGV(.Item(i, 2), .Item(i + 1, 2), .Item(i, 14))
+                        Else
+                            .Item(i, 14) = 0
+                        End If
 
                         .Item(i, 16) = .Item(i, 13)
                         .Item(i, 17) = ((.Item(i, 9) / 100) * .Item(i, 14)) / 360 * .Item(i, 16)

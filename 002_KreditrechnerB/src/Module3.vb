@@ -247,6 +247,7 @@ Module Module3
             End If
 
         Loop Until Zeile = anzahl
+        fg.Rows.Count = Zeile + startzeile + 1
     End Sub
 
     ''' <summary>
@@ -376,7 +377,7 @@ Module Module3
     ''' This builds dd.MM.yyyy text. A one-digit day or month gets a leading zero and a two-digit
     ''' year gets the prefix "20", e.g. 7, 3, 24 gives 07.03.2024.
     ''' </summary>
-    Public Sub Datumwandler(ByVal Tag As String, ByVal Monat As String, ByVal Jahr As String, ByVal Datum As String)
+    Public Sub Datumwandler(ByVal Tag As String, ByVal Monat As String, ByVal Jahr As String, ByRef Datum As String)
 
         Dim Tag1, Monat1, Jahr1 As String
         If Len(Trim(Tag)) = 1 Then
@@ -504,7 +505,8 @@ Module Module3
                 GoTo keintermin
         End Select
         Dim letzterTag2 As Date
-        ' This moves the anchor forward in m-month steps until it lies after the first row's date.
+        ' This moves the anchor forward in m-month steps, each to its month's last day, until it
+        ' lies after the first row's date.
         If fg(1, 1) >= letzterTag Then
             Do
                 letzterTag = DateAdd(DateInterval.Month, m, letzterTag)
@@ -513,6 +515,7 @@ Module Module3
                 Do
                     letzterTag = DateAdd(DateInterval.Day, 1, letzterTag)
                 Loop While DatePart(DateInterval.Month, letzterTag2) = DatePart(DateInterval.Month, letzterTag)
+                letzterTag = DateAdd(DateInterval.Day, -1, letzterTag)
             Loop While (fg(1, 1) >= letzterTag)
         End If
         ' Interest dates step m months with month-end handling and are appended after the existing

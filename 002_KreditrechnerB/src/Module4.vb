@@ -303,7 +303,9 @@ Module Module4
             j = i - 1
         End If
 
-        fg(i, 19) = fg(j, 19) + fg(i, 18)
+        ' Row 1 has no row above, so its running total is its own interest; j there still points
+        ' at the row Zinstagerechnen looked at.
+        fg(i, 19) = If(i = 1, 0, fg(j, 19)) + fg(i, 18)
 
     End Sub
 

@@ -131,6 +131,16 @@ Partial Public Class KreditrechnerBTests
         Return pfad
     End Function
 
+    ''' <summary>Runs work while the program's data folder is gone.</summary>
+    Private Shared Sub OhneDatenordner(work As Action)
+        IO.Directory.Move(Module1.appdatapath, Module1.appdatapath & "-weg")
+        Try
+            work()
+        Finally
+            IO.Directory.Move(Module1.appdatapath & "-weg", Module1.appdatapath)
+        End Try
+    End Sub
+
 #Region "Jobs"
     <Fact>
     Public Sub Start_AsksTheExpiryCheck_ThenShowsTheWindowWithGridsAndSettings()
@@ -240,6 +250,11 @@ Partial Public Class KreditrechnerBTests
                 Rechnen()
                 Assert.Equal("10.800,00 €", Kurz(3))
                 Assert.Equal(0, CDbl(Last(f.fg, 19)), 2)
+                ' costs spread over 4 quarterly instalments, 25 € each
+                f.Combo17.SelectedIndex = 2 : f.BKosten.Value = 100
+                f.fgRKredit(1, 2) = "2700" : f.fgRKredit(1, 3) = "3 vierteljährlich" : f.fgRKredit(1, 4) = "4"
+                Rechnen()
+                Assert.Equal("100,00 €", Kurz(7))
             End Sub, "No")
     End Sub
 
@@ -343,7 +358,16 @@ Partial Public Class KreditrechnerBTests
                 Assert.True(f.Tree.Nodes(0).Nodes(0).Checked And f.Tree.Nodes(1).Nodes(2).Checked)
                 f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(2)
                 Assert.Equal({"Rente", "100"}, {f.LVName.Text, f.LVRate.Text})
-            End Sub)
+                ' a group header keeps what was typed; after a cancelled switch and a save, the next slot is loaded
+                f.LVName.Text = "Pension"
+                f.Tree.SelectedNode = f.Tree.Nodes(1)
+                Assert.Equal("Pension", f.LVName.Text)
+                f.fgLVSzKeyPressEdit(f.fgLVSz, New C1.Win.C1FlexGrid.KeyPressEditEventArgs(1, 1, "1"c))
+                f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(3)
+                f.ToolStripButtonSpeichern.PerformClick()
+                f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(3)
+                Assert.Equal("", f.LVName.Text)
+            End Sub, "Cancel")
         IO.File.Delete(pfad)
     End Sub
 
@@ -403,6 +427,9 @@ Partial Public Class KreditrechnerBTests
                 Dim doc = PdfSharp.Pdf.IO.PdfReader.Open(pdf, PdfSharp.Pdf.IO.PdfDocumentOpenMode.Import)
                 Assert.Equal(CInt(Math.Ceiling((f.fg.Rows.Count - 1) / 40)), doc.PageCount)
                 Assert.True(doc.PageCount > 1 And doc.Pages(0).Width > doc.Pages(0).Height)
+                ' without the data folder the save fails once and says so
+                OhneDatenordner(Sub() f.Export.PerformClick())
+                Assert.Equal({Ui.Seen(0), Ui.Seen(0)}, Ui.Seen)
             End Sub)
     End Sub
 
@@ -429,6 +456,10 @@ Partial Public Class KreditrechnerBTests
                                        End Using
                                        ' the print headers take it again
                                        Assert.Equal("Annuitätendarlehen Haus", Module1.Kopfzeile)
+                                       ' without the data folder the export fails once and says so
+                                       OhneDatenordner(Sub() f.ToolStripExcel.PerformClick())
+                                       Assert.StartsWith("Fehler: ", Ui.Seen.Last())
+                                       Assert.Equal(1, f.fgS.Rows.Fixed)
                                    End Sub))
     End Sub
 
@@ -517,6 +548,13 @@ Partial Public Class KreditrechnerBTests
                 Assert.Equal({100.0, 100.0}, Plan(2).Select(Function(r) CDbl(f.fg(r, 5))))
                 Assert.Equal(9899.75, CDbl(Last(f.fg, 19)), 2)
                 Assert.Equal({"200,00 €", "9.899,75 €", "6,16778 %"}, {Kurz(3), Kurz(8), Kurz(25)})
+                ' an instalment or a repayment settlement after the term ends the plan without an error box
+                For Each t In {(f.Zahlungsdatum, 2), (f.Tilgungsdatum, 5)}
+                    Loan(2)
+                    t.Item1.Value = #3/31/2020#
+                    Rechnen()
+                    Assert.Equal({0, t.Item2}, {Ui.Seen.Count, CInt(Last(f.fg, 3))})
+                Next
             End Sub)
     End Sub
 
@@ -543,6 +581,10 @@ Partial Public Class KreditrechnerBTests
                 Rechnen()
                 Assert.Equal(5000, CDbl(Last(f.fg, 19)), 2)
                 Assert.True(CDbl(f.fg(Plan(2).First, 5)) > 200)
+                ' with no instalment within the term no rate changes the debt: the search stops
+                f.Zinsbindung.Value = 2 : f.Zahlungsdatum.Value = #3/31/2020#
+                Rechnen()
+                Assert.Equal(10000, CDbl(Last(f.fg, 19)), 2)
                 f.RadioButton3.Checked = True
                 f.RadioButton6.Checked = True
                 Rechnen()
@@ -623,6 +665,13 @@ Partial Public Class KreditrechnerBTests
                 f.fgstilg.Row = 1
                 f.fgstilg_Keydown(f.fgstilg, New KeyEventArgs(Keys.Delete))
                 Assert.Equal({"", "", "", ""}, {f.fgstilg(1, 1), f.fgstilg(1, 2), f.fgstilg(1, 3), f.fgstilg(1, 4)})
+                ' with the cursor on the amount, Delete checks the emptied date, not the amount
+                For Each g In {f.fgzins, f.fgstilg, f.fggebühr, f.fgrate, f.fgAusz, f.fgLVSz, f.fgInvZ, f.fgInvE, f.fgRKredit}
+                    g.Row = 1 : g.Col = 1
+                    g(1, 1) = "15.06.2020" : g(1, 2) = "500" : g.Col = 2
+                    GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(g, {New KeyEventArgs(Keys.Delete)})
+                    Assert.Equal(g.Name & "|", g.Name & "|" & f.TTs.Text)
+                Next
                 f.fgAusz.Row = 2 : f.fgAusz.Row = 1 : f.fgAusz.Col = 2
                 Dim typed = "1,5,".Select(Function(c)
                                               Dim k As New C1.Win.C1FlexGrid.KeyPressEditEventArgs(1, 2, c)
