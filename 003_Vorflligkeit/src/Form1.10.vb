@@ -39,8 +39,9 @@ Partial Public Class Form1
             hi3 = ((((Anfangsschuld / (1 - (Disagio.Value / 100))) * (zins.Value / 100)) * hi1) / 12)
             hi3 = ((0.5 * hi3) + (Anfangsschuld / (1 - (Disagio.Value / 100)))) - RSchuld.Value
 
-            ' Per-month amount scaled to the interval; hi1 of zero gives Infinity or NaN, not an
-            ' exception.
+            ' Per-month amount scaled to the interval; a term within one calendar month counts as
+            ' one month, so the start value stays finite.
+            If hi1 = 0 Then hi1 = 1
             hi3 = hi2 * (hi3 / hi1)
 
             Betrag = hi3

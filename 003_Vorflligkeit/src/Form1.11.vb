@@ -437,7 +437,7 @@ Partial Public Class Form1
                 fgS.Location = New Point(15000, 0)
                 fgSt.Location = New Point(15000, 0)
 
-                fgEfftableau.Select(0, 0, 0, 0)
+                fgBarwerttableau.Select(0, 0, 0, 0)
                 Dim ra As CellRange
 
 

@@ -59,8 +59,9 @@ Partial Public Class Form1
                     Next
                 End If
             End If
-            ' Keystrokes while öffnenstart is set neither call ausblenden nor mark the data as
-            ' changed.
+            ' A refused key changes nothing. Keystrokes while öffnenstart is set neither call
+            ' ausblenden nor mark the data as changed.
+            If e.Handled Then Exit Sub
             If Not öffnenstart Then
                 ausblenden()
                 datenänderung = True
@@ -92,26 +93,26 @@ Partial Public Class Form1
         If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
-                If Len(fgzins.Item(fgzins.Row, fgzins.Col)) > 0 Then
+                If Len(fgzins.Item(e.Row, e.Col)) > 0 Then
                     ' Only the formats in zulässig are accepted, read with the current culture. On
                     ' success the cell is rewritten as CStr of the date, so every accepted entry
                     ' is shown in one culture-dependent form. If that write raises CellChanged
                     ' again, the new text is parsed a second time and must itself match a format
                     ' in zulässig.
-                    loctoParseExact = Date.ParseExact(fgzins.Item(fgzins.Row, fgzins.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                    fgzins.Item(fgzins.Row, fgzins.Col) = CStr(loctoParseExact)
+                    loctoParseExact = Date.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                    fgzins.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim r As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(fgzins.Row, fgzins.Col, fgzins.Row, fgzins.Col)
+                    Dim r As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     r.Style = fgzins.Styles("white")
                 End If
             Catch
                 ' A failed parse empties the cell, gives it the "red" style and leaves the message
                 ' in the status label until a later valid date clears it.
-                fgzins.Item(fgzins.Row, e.Col) = ""
+                fgzins.Item(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim r As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(fgzins.Row, e.Col, fgzins.Row, e.Col)
+                Dim r As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 r.Style = fgzins.Styles("red")
             End Try
         End If
@@ -178,6 +179,7 @@ Partial Public Class Form1
                     e.KeyChar = ""
                 End If
             End If
+            If e.Handled Then Exit Sub
             If Not öffnenstart Then
                 ausblenden()
                 datenänderung = True
@@ -195,19 +197,19 @@ Partial Public Class Form1
         If EditorAn Then
             If e.Col = 1 Then
                 Try
-                    If Len(fgstilg.Item(fgstilg.Row, fgstilg.Col)) > 0 Then
-                        loctoParseExact = Date.ParseExact(fgstilg.Item(fgstilg.Row, fgstilg.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                        fgstilg.Item(fgstilg.Row, fgstilg.Col) = CStr(loctoParseExact)
+                    If Len(fgstilg.Item(e.Row, e.Col)) > 0 Then
+                        loctoParseExact = Date.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                        fgstilg.Item(e.Row, e.Col) = CStr(loctoParseExact)
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
-                        Dim r As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(fgstilg.Row, fgstilg.Col, fgstilg.Row, fgstilg.Col)
+                        Dim r As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                         r.Style = fgstilg.Styles("white")
                     End If
                 Catch
-                    fgstilg.Item(fgstilg.Row, e.Col) = ""
+                    fgstilg.Item(e.Row, e.Col) = ""
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
                     TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                    Dim r As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(fgstilg.Row, e.Col, fgstilg.Row, e.Col)
+                    Dim r As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     r.Style = fgstilg.Styles("red")
                 End Try
             ElseIf e.Col = 3 Then
@@ -284,6 +286,7 @@ Partial Public Class Form1
                     Next
                 End If
             End If
+            If e.Handled Then Exit Sub
             If Not öffnenstart Then
                 ausblenden()
                 datenänderung = True
@@ -301,19 +304,19 @@ Partial Public Class Form1
         If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
-                If Len(fggebühr.Item(fggebühr.Row, fggebühr.Col)) > 0 Then
-                    loctoParseExact = Date.ParseExact(fggebühr.Item(fggebühr.Row, fggebühr.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                    fggebühr.Item(fggebühr.Row, fggebühr.Col) = CStr(loctoParseExact)
+                If Len(fggebühr.Item(e.Row, e.Col)) > 0 Then
+                    loctoParseExact = Date.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                    fggebühr.Item(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
-                    Dim r As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(fggebühr.Row, fggebühr.Col, fggebühr.Row, fggebühr.Col)
+                    Dim r As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     r.Style = fggebühr.Styles("white")
                 End If
             Catch
-                fggebühr.Item(fggebühr.Row, e.Col) = ""
+                fggebühr.Item(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim r As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(fggebühr.Row, e.Col, fggebühr.Row, e.Col)
+                Dim r As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 r.Style = fggebühr.Styles("red")
             End Try
         End If
@@ -379,6 +382,7 @@ Partial Public Class Form1
                     Next
                 End If
             End If
+            If e.Handled Then Exit Sub
             If Not öffnenstart Then
                 ausblenden()
                 datenänderung = True

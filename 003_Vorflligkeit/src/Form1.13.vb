@@ -10,23 +10,23 @@ Partial Public Class Form1
         If e.Col = 1 Then
             Try
                 ' An empty cell is not checked and keeps its current style.
-                If Len(fgrate(fgrate.Row, fgrate.Col)) > 0 Then
+                If Len(fgrate(e.Row, e.Col)) > 0 Then
                     ' Only the formats listed in zulässig are accepted, read with the current
                     ' culture. On success the cell is rewritten with CStr of the parsed date, so
                     ' every stored date has one form whichever pattern matched.
-                    loctoParseExact = Date.ParseExact(fgrate(fgrate.Row, fgrate.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgrate(fgrate.Row, fgrate.Col) = CStr(loctoParseExact)
+                    loctoParseExact = Date.ParseExact(fgrate(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgrate(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = System.Drawing.Color.Empty
-                    Dim s As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(fgrate.Row, fgrate.Col, fgrate.Row, fgrate.Col)
+                    Dim s As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     s.Style = fgrate.Styles("white")
                 Else
                 End If
             Catch
-                fgrate(fgrate.Row, e.Col) = ""
+                fgrate(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim s As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(fgrate.Row, e.Col, fgrate.Row, e.Col)
+                Dim s As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 s.Style = fgrate.Styles("red")
             End Try
         End If
@@ -107,8 +107,9 @@ Partial Public Class Form1
                     e.Handled = True
                 End If
             End If
-            ' While öffnenstart is True, keystrokes do not count as changes and earlier results
-            ' stay visible.
+            ' A refused key changes nothing. While öffnenstart is True, keystrokes do not count as
+            ' changes and earlier results stay visible.
+            If e.Handled Then Exit Sub
             If öffnenstart = False Then
                 Call ausblenden()
                 datenänderung = True
@@ -129,21 +130,21 @@ Partial Public Class Form1
         If EditorAn = False Then Exit Sub
         If e.Col = 1 Then
             Try
-                If Len(fgAusz(fgAusz.Row, fgAusz.Col)) > 0 Then
-                    loctoParseExact = Date.ParseExact(fgAusz(fgAusz.Row, fgAusz.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgAusz(fgAusz.Row, fgAusz.Col) = CStr(loctoParseExact)
+                If Len(fgAusz(e.Row, e.Col)) > 0 Then
+                    loctoParseExact = Date.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgAusz(e.Row, e.Col) = CStr(loctoParseExact)
                     TTs.Text = ""
                     TTs.BackColor = System.Drawing.Color.Empty
-                    Dim s As C1.Win.C1FlexGrid.CellRange = fgAusz.GetCellRange(fgAusz.Row, fgAusz.Col, fgAusz.Row, fgAusz.Col)
+                    Dim s As C1.Win.C1FlexGrid.CellRange = fgAusz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     s.Style = fgAusz.Styles("white")
                 Else
                 End If
             Catch
                 'sicherstellen,dass Datum danach nicht doch gesperrt...
-                fgAusz(fgAusz.Row, e.Col) = ""
+                fgAusz(e.Row, e.Col) = ""
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Das eingegebene Datum war fehlerhaft"
-                Dim s As C1.Win.C1FlexGrid.CellRange = fgAusz.GetCellRange(fgAusz.Row, e.Col, fgAusz.Row, e.Col)
+                Dim s As C1.Win.C1FlexGrid.CellRange = fgAusz.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                 s.Style = fgAusz.Styles("red")
             End Try
         End If
@@ -207,6 +208,7 @@ Partial Public Class Form1
                     e.Handled = True
                 End If
             End If
+            If e.Handled Then Exit Sub
             If öffnenstart = False Then
                 Call ausblenden()
                 datenänderung = True
@@ -292,6 +294,7 @@ Partial Public Class Form1
                     e.Handled = True
                 End If
             End If
+            If e.Handled Then Exit Sub
             If öffnenstart = False Then
                 Call ausblenden()
                 datenänderung = True
@@ -319,26 +322,26 @@ Partial Public Class Form1
 
     Private Sub fgSteu_cellchanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgSteu.CellChanged
         Try
-            ' Only rows after row 1 in the year column are checked. Column 1 takes digits only, so
-            ' the length test is the whole year check: four digits or empty pass.
-            If e.Col = 1 And e.Row > 1 Then
-                If Len(fgSteu(fgSteu.Row, fgSteu.Col)) <> 4 And Len(fgSteu(fgSteu.Row, fgSteu.Col)) <> 0 Then
+            ' Every row of the year column is checked. Column 1 takes digits only, so the length
+            ' test is the whole year check: four digits or empty pass.
+            If e.Col = 1 And e.Row >= 1 Then
+                If Len(fgSteu(e.Row, e.Col)) <> 4 And Len(fgSteu(e.Row, e.Col)) <> 0 Then
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
                     TTs.Text = "Geben Sie das Jahr vierstellig ein (z.B. 2005)"
-                    Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(fgSteu.Row, e.Col, fgSteu.Row, e.Col)
+                    Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     s.Style = fgSteu.Styles("red")
                 Else
                     TTs.Text = ""
                     TTs.BackColor = System.Drawing.Color.Empty
-                    Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(fgSteu.Row, e.Col, fgSteu.Row, e.Col)
+                    Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(e.Row, e.Col, e.Row, e.Col)
                     s.Style = fgSteu.Styles("white")
                 End If
             End If
         Catch
-            fgSteu(fgSteu.Row, e.Col) = ""
+            fgSteu(e.Row, e.Col) = ""
             TTs.BackColor = Color.FromArgb(255, 160, 122)
             TTs.Text = "Geben Sie das Jahr vierstellig ein (z.B. 2005)"
-            Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(fgSteu.Row, e.Col, fgSteu.Row, e.Col)
+            Dim s As C1.Win.C1FlexGrid.CellRange = fgSteu.GetCellRange(e.Row, e.Col, e.Row, e.Col)
             s.Style = fgSteu.Styles("red")
         End Try
     End Sub

@@ -103,7 +103,7 @@ Partial Public Class Form1
                     hi8 = hi8 + 1
                 End If
                 If hi8 = 2 Then
-                    With fgrate.GetCellRange(1, 1, 49, 2)
+                    With fgzins.GetCellRange(1, 1, 49, 2)
                         .Style = fgzins.Styles("White")
                     End With
                     Exit For
@@ -133,7 +133,7 @@ Partial Public Class Form1
                     ' Here a row counts as empty only if column 4 is blank as well. Text in column
                     ' 4 alone, with columns 1 to 3 blank, is reported as an incomplete row.
                     If fgstilg(i, 4) = "" Then
-                        With fgrate.GetCellRange(1, 1, 49, 3)
+                        With fgstilg.GetCellRange(1, 1, 49, 3)
                             .Style = fgstilg.Styles("White")
                         End With
                         Exit For
@@ -171,7 +171,7 @@ Partial Public Class Form1
                 End If
 
                 If hi8 = 4 Then
-                    With fgrate.GetCellRange(1, 1, 49, 4)
+                    With fggebühr.GetCellRange(1, 1, 49, 4)
                         .Style = fggebühr.Styles("White")
                     End With
                     Exit For
@@ -195,7 +195,7 @@ Partial Public Class Form1
                     hi8 = hi8 + 1
                 End If
                 If hi8 = 2 Then
-                    With fgrate.GetCellRange(1, 1, 49, 2)
+                    With fgAusz.GetCellRange(1, 1, 49, 2)
                         .Style = fgAusz.Styles("White")
                     End With
                     Exit For
@@ -233,11 +233,11 @@ Partial Public Class Form1
                 TabC.SelectedIndex = 0
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Bitte geben Sie die Zinsbindungsdauer ein."
-                Disagio.BackColor = Color.FromArgb(255, 160, 122)
-                Disagio.Focus()
+                Zinsbindung.BackColor = Color.FromArgb(255, 160, 122)
+                Zinsbindung.Focus()
                 Exit Sub
             Else
-                Disagio.BackColor = Color.Empty
+                Zinsbindung.BackColor = Color.Empty
             End If
 
             If RadioButton5.Checked And Zinsbindungsdatum.Text = "" Then

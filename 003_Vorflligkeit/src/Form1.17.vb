@@ -345,9 +345,9 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds Fußzeile from the settings grid fgVW, using column 1. Rows 14, 15, 13 and 16 are
-    ''' checkboxes for the optional parts, and Firmenname is always added. Errors are reported in a
-    ''' message box and the footer is left as it stood.
+    ''' Builds Fußzeile from the settings grid fgVW, using column 1. Rows 14, 15 and 13 are
+    ''' checkboxes for the optional parts, row 16 is the settings' extra footer text, and Firmenname
+    ''' is always added. Errors are reported in a message box and the footer is left as it stood.
     ''' </summary>
     Private Sub Druckformatierung()
         Dim Dat As String

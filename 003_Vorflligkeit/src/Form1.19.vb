@@ -165,7 +165,7 @@ Partial Public Class Form1
                         ' Seitenumbruchabstand erzeugen
 
                         zf = 40 ' alle 40 Zeilen wird ein Umbruch erzeugt
-                        cc = fgV.Cols.Count
+                        cc = fgEfftableau.Cols.Count
                         For gMod = fgEfftableau.Rows.Fixed To fgEfftableau.Rows.Count - 1
                             fgEfftableau.Rows(gMod).UserData = IIf((gMod Mod zf) = 0, "*", Nothing)
                         Next gMod
@@ -195,7 +195,7 @@ Partial Public Class Form1
                         ' Seitenumbruchabstand erzeugen
 
                         zf = 40 ' alle 40 Zeilen wird ein Umbruch erzeugt
-                        cc = fgV.Cols.Count
+                        cc = fgBarwerttableau.Cols.Count
                         For gMod = fgBarwerttableau.Rows.Fixed To fgBarwerttableau.Rows.Count - 1
                             fgBarwerttableau.Rows(gMod).UserData = IIf((gMod Mod zf) = 0, "*", Nothing)
                         Next gMod
@@ -303,6 +303,7 @@ Partial Public Class Form1
 
                 ' Any failure while marking or saving a grid ends here. The status label gets the
                 ' error colour and shows fehlertext, not the exception message.
+                Me.Cursor = Cursors.Default
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = fehlertext
             End Try

@@ -95,7 +95,7 @@ Partial Public Class Form1
                         Dim i As Int32
                         Dim j As Int32
                         Dim k As Int32 = 40
-                        Dim m As Int32 = fgV.Cols.Count
+                        Dim m As Int32 = fgEfftableau.Cols.Count
                         For i = fgEfftableau.Rows.Fixed To fgEfftableau.Rows.Count - 1
                             fgEfftableau.Rows(i).UserData = IIf(CBool(i Mod k), Nothing, "*")
                         Next
@@ -116,7 +116,7 @@ Partial Public Class Form1
                         Dim i As Int32
                         Dim j As Int32
                         Dim k As Int32 = 40
-                        Dim m As Int32 = fgV.Cols.Count
+                        Dim m As Int32 = fgBarwerttableau.Cols.Count
                         For i = fgBarwerttableau.Rows.Fixed To fgBarwerttableau.Rows.Count - 1
                             fgBarwerttableau.Rows(i).UserData = IIf(CBool(i Mod k), Nothing, "*")
                         Next
@@ -191,6 +191,7 @@ Partial Public Class Form1
                 ' The inner Catch reports export failures in a salmon-coloured status label
                 ' instead of a message box. The outer Catch handles errors from the status reset
                 ' and pdf_Überschrift.
+                Me.Cursor = Cursors.Default
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = fehlertext
             End Try
@@ -228,6 +229,7 @@ Partial Public Class Form1
                 'Cursor-Icon reaktivieren:
                 Me.Cursor = Cursors.Default
             Catch
+                Me.Cursor = Cursors.Default
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = fehlertext
             End Try
@@ -321,6 +323,7 @@ Partial Public Class Form1
             Ergebnis_Nacheinstellung()
 
         Catch ex As Exception
+            Ergebnis_Nacheinstellung()
             MsgBox($"Fehler: {ex.Message}")
         End Try
 

@@ -113,14 +113,15 @@ Partial Public Class Form1
 
 
     ''' <summary>
-    ''' Keyboard preview stays off both while QE has focus and after it loses focus.
+    ''' Keyboard preview is off while QE has focus and on again once it loses focus, as for the
+    ''' input grids.
     ''' </summary>
     Private Sub QE_Gotfocus(sender As System.Object, e As System.EventArgs) Handles QE.GotFocus
         Me.KeyPreview = False
     End Sub
 
     Private Sub QE_lostfocus(sender As System.Object, e As System.EventArgs) Handles QE.LostFocus
-        Me.KeyPreview = False
+        Me.KeyPreview = True
     End Sub
 
 #Region "Easy-Version"
@@ -209,50 +210,55 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub PEX_übernehmen()
         Cursor = Cursors.WaitCursor
+        Try
 
-        Dim fg0 As New C1.Win.C1FlexGrid.C1FlexGrid
-        fg0.LoadExcel(CPath)
+            Dim fg0 As New C1.Win.C1FlexGrid.C1FlexGrid
+            fg0.LoadExcel(CPath)
 
-        ' Scans bottom-up and skips header row 0. With dates ascending, the first hit is the
-        ' latest row not after Ablösetermin. If no row qualifies, fgWZins is left unchanged.
-        For i = fg0.Rows.Count - 1 To 1 Step -1
+            ' Scans bottom-up and skips header row 0 and rows without a date. With dates
+            ' ascending, the first hit is the latest row not after Ablösetermin. If no row
+            ' qualifies, fgWZins is left unchanged.
+            For i = fg0.Rows.Count - 1 To 1 Step -1
 
 
-            If CDate(fg0(i, 1)) <= Ablösetermin.Value Then
+                If IsDate(fg0(i, 1)) AndAlso CDate(fg0(i, 1)) <= Ablösetermin.Value Then
 
-                ' Sheet columns 2 to 11 map to fgWZins rows 2 to 11.
-                fgWZins(2, 2) = CDbl(fg0(i, 2))
-                fgWZins(3, 2) = CDbl(fg0(i, 3))
-                fgWZins(3, 2) = CDbl(fg0(i, 3))
-                fgWZins(4, 2) = CDbl(fg0(i, 4))
+                    ' Sheet columns 2 to 11 map to fgWZins rows 2 to 11.
+                    fgWZins(2, 2) = CDbl(fg0(i, 2))
+                    fgWZins(3, 2) = CDbl(fg0(i, 3))
+                    fgWZins(3, 2) = CDbl(fg0(i, 3))
+                    fgWZins(4, 2) = CDbl(fg0(i, 4))
 
-                fgWZins(5, 2) = CDbl(fg0(i, 5))
-                fgWZins(6, 2) = CDbl(fg0(i, 6))
-                fgWZins(7, 2) = CDbl(fg0(i, 7))
-                fgWZins(8, 2) = CDbl(fg0(i, 8))
-                fgWZins(9, 2) = CDbl(fg0(i, 9))
-                fgWZins(10, 2) = CDbl(fg0(i, 10))
-                fgWZins(11, 2) = CDbl(fg0(i, 11))
-                fgWZins(12, 2) = CDbl(fg0(i, 11))
+                    fgWZins(5, 2) = CDbl(fg0(i, 5))
+                    fgWZins(6, 2) = CDbl(fg0(i, 6))
+                    fgWZins(7, 2) = CDbl(fg0(i, 7))
+                    fgWZins(8, 2) = CDbl(fg0(i, 8))
+                    fgWZins(9, 2) = CDbl(fg0(i, 9))
+                    fgWZins(10, 2) = CDbl(fg0(i, 10))
+                    fgWZins(11, 2) = CDbl(fg0(i, 11))
+                    fgWZins(12, 2) = CDbl(fg0(i, 11))
 
-                ' Row 1 is extrapolated linearly from rows 2 and 3. For example 1.20 and 1.50 give
-                ' erg 0.30 and row 1 0.90.
-                Dim erg As Single
-                erg = fgWZins(3, 2) - fgWZins(2, 2)
-                fgWZins(1, 2) = CDbl(fgWZins(2, 2) - erg)
+                    ' Row 1 is extrapolated linearly from rows 2 and 3. For example 1.20 and 1.50 give
+                    ' erg 0.30 and row 1 0.90.
+                    Dim erg As Single
+                    erg = fgWZins(3, 2) - fgWZins(2, 2)
+                    fgWZins(1, 2) = CDbl(fgWZins(2, 2) - erg)
 
-                For j = 1 To 12
+                    For j = 1 To 12
 
-                    runden(fgWZins(j, 2), 5)
+                        runden(fgWZins(j, 2), 5)
 
-                Next
+                    Next
 
-                ' Only the first matching row is used.
-                Exit For
+                    ' Only the first matching row is used.
+                    Exit For
 
-            End If
+                End If
 
-        Next
+            Next
+        Catch ex As Exception
+            MsgBox("Fehler: " & ex.Message)
+        End Try
         Cursor = Cursors.Default
     End Sub
 

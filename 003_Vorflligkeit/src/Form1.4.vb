@@ -272,6 +272,13 @@ Partial Public Class Form1
             KeyPreview = True
             Cursor = Cursors.Default
         Catch ex As Exception
+            ' A cell that fails to convert leaves the fields part-filled; the flags, hiding and
+            ' key preview are set as after a full load.
+            öffnenstart = False
+            openmoken = False
+            datenänderung = False
+            Call ausblenden()
+            KeyPreview = True
             TTs.Text = fehlertext
             Cursor = Cursors.Default
         End Try

@@ -25,15 +25,19 @@ Partial Public Class Form1
                     Call ZinstagePANGV(d1, Kündigung, Tage1)
                     d2 = CDate(fg.Item(i, 2))
                     Call ZinstagePANGV(d1, d2, Tage2)
-                    ' Adds the share of the previous row's column 17 for the days up to
-                    ' termination. For example, with 15 of 30 days and 200, it adds 100.
-                    Tage3 = Kumulativ + (Tage1 / Tage2) * (fg.Item(i - 1, 17))
+                    ' Adds the interest accrued before the previous row and the share of its
+                    ' column 17 for the days up to termination. For example, with 15 of 30 days
+                    ' and 200, the share is 100. Interest this row settles after termination is
+                    ' taken out of Kumulativ again.
+                    Tage3 = Kumulativ - fg.Item(i, 15) + (Tage1 / Tage2) * (fg.Item(i - 1, 17)) + fg.Item(i - 1, 18) - fg.Item(i - 1, 17)
                     Exit For
                 End If
+                ' With no row date after the termination date, all interest is used up.
+                Tage3 = Kumulativ
             Next
         Else
-            ' If the termination date is not after the credit date, or no row date lies after it,
-            ' Tage3 stays 0 and the whole Disagio is refunded.
+            ' If the termination date is not after the credit date, Tage3 stays 0 and the whole
+            ' Disagio is refunded.
             Tage3 = 0
         End If
 
@@ -160,13 +164,16 @@ Partial Public Class Form1
                             d2 = CDate(fg.Item(i, 2))
                             Call ZinstagePANGV(d1, d2, Tage2)
 
-                            If Tage2 <> 0 Then
+                            ' A last row on or before the accrual date leaves nothing accrued.
+                            If Tage2 <> 0 And d2 > Abgrenzdatum Then
                                 Tage3 = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
                                 Tage3 = 0
                             End If
 
-                            Abgrenzung = Kumulativ + Tage3
+                            ' Kumulativ includes this row; interest it settles after the accrual date
+                            ' belongs to the next period.
+                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + Tage3 Else Abgrenzung = Kumulativ + Tage3
 
                             fgRAP(j, 1) = Abgrenzdatum
                             fgRAP(j, 2) = Abgrenzung
@@ -210,14 +217,15 @@ Partial Public Class Form1
                             d2 = CDate(fg.Item(i, 2))
                             Call ZinstagePANGV(d1, d2, Tage2)
 
-                            If Tage2 <> 0 Then
-                                Tage3 = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17))
+                            ' Interest is accrued as in the branch above.
+                            If Tage2 <> 0 And d2 > Abgrenzdatum Then
+                                Tage3 = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
                                 Tage3 = 0
                             End If
 
 
-                            Abgrenzung = Kumulativ + Tage3
+                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + Tage3 Else Abgrenzung = Kumulativ + Tage3
 
                             Graph1 = Abgrenzdatum
                             ' Clamped so that days after enddatum use up no Disagio.
@@ -248,6 +256,8 @@ Partial Public Class Form1
                                 Abgrenzdatum = DateAdd(DateInterval.Day, -1, datum2)
 
                             End If
+                            ' Same step-back as in the branch above.
+                            If Abgrenzdatum <= fg.Item(i, 2) Then i = i - 1
 
                         End If
                     End If

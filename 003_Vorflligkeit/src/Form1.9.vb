@@ -87,16 +87,19 @@ Partial Public Class Form1
                             Dat2 = fg(i, 2)
 
                             ZinstagePANGV(Dat, Dat2, tagePeriode)
-                            If tagePeriode <> 0 Then
+                            If tagePeriode <> 0 And Dat2 > Dat1 Then
                                 ' Accrued share of the previous row's column 17 up to the year
                                 ' end, pro rata by days, e.g. 30 of 90 days takes a third. A
-                                ' zero-length period adds nothing.
+                                ' zero-length period, or a last row on or before the year end,
+                                ' leaves nothing accrued.
                                 neustbetrag = (tageBis / tagePeriode) * fg(i - 1, 17) + fg(i - 1, 18) - fg(i - 1, 17)
                             Else
                                 neustbetrag = 0
                             End If
 
-                            neusteuer = Kzsumm + neustbetrag
+                            ' Kzsumm already includes this row; interest it settles after the year
+                            ' end belongs to the next year.
+                            If Dat2 > Dat1 Then neusteuer = Kzsumm - fg(i, 15) + neustbetrag Else neusteuer = Kzsumm + neustbetrag
                             fgSt(j, 1) = Dat1
                             fgSt(j, 2) = neusteuer
                             fgSt(j, 3) = neustbetrag
@@ -129,9 +132,9 @@ Partial Public Class Form1
 
                             fgSt(j, 7) = fgSt(j, 4) + fgSt(j, 6)
 
-                            ' gsaldo already includes this row, which lies after the year end. A
+                            ' gsaldo already includes this row. When it lies after the year end, a
                             ' nonzero fee on it is carried into the next year instead of this one.
-                            If fg(i, 8) = 0 Then
+                            If fg(i, 8) = 0 Or Dat2 <= Dat1 Then
                                 fgSt(j, 8) = gsaldo
                                 gsaldo = 0
                             Else
@@ -163,7 +166,8 @@ Partial Public Class Form1
             Else
                 j = 2
                 ' Rows of the same calendar year are summed into one line; a change of year opens
-                ' a new line.
+                ' a new line. The first line is the year of the first row.
+                fgSt(j, 1) = "31.12." & Year(fg(1, 2))
                 For i = 2 To fg.Rows.Count - 1
                     If Year(fg(i, 2)) = Year(fg(i - 1, 2)) Then
                         fgSt(j, 1) = "31.12." & Year(fg(i, 2))

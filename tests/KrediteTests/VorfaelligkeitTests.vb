@@ -85,6 +85,34 @@ Public Class VorfaelligkeitTests
         For i = 1 To 12 : G("fgWZins")(i, 2) = "2" : Next
     End Sub
 
+    ''' <summary>
+    ''' New data: repayment loan of 100,000 at 6 %, repaid from 15.01.2020 monthly (0) or yearly (3),
+    ''' interest settled quarterly from 01.04.2020, so a year often ends between a row and its interest.
+    ''' </summary>
+    Private Shared Sub Quartalszinsen(tilgung As Double, zahlweise As Integer)
+        Kredit()
+        F.combo1.SelectedIndex = 1
+        F.Tzins.Value = tilgung
+        F.Combo2.SelectedIndex = zahlweise : F.Combo3.SelectedIndex = zahlweise : F.Combo4.SelectedIndex = 1
+        F.Zahlungsdatum.Value = "15.01.2020" : F.Tilgungsdatum.Value = "15.01.2020" : F.Zinsdatum.Value = "01.04.2020"
+    End Sub
+
+    ''' <summary>
+    ''' Each dated line of fgRAP or fgSt: its cumulated interest is the interest the plan settled up
+    ''' to that date plus the interest accrued since.
+    ''' </summary>
+    Private Shared Sub ZinsenJeStichtag(t As C1FlexGrid)
+        Dim fg = G("fg")
+        For r = 2 To t.Rows.Count - 1
+            If Not IsDate(t(r, 1)) Then Continue For
+            Dim gezahlt = 0.0
+            For z = 1 To fg.Rows.Count - 1
+                If CDate(fg(z, 2)) <= CDate(t(r, 1)) Then gezahlt += CDbl(fg(z, 15))
+            Next
+            Assert.Equal(Cent(gezahlt + CDbl(t(r, 3))), Cent(t(r, 2)))
+        Next
+    End Sub
+
 #Region "Jobs"
 
     <Fact>
@@ -223,6 +251,15 @@ Public Class VorfaelligkeitTests
                    Assert.Equal({18000.0, 6000.0}, {Cent(G("fgDis")(5, 2)), Cent(G("fgDis")(6, 2))})
                    ' 5,000 * 12,000 / 18,000
                    Assert.Equal(3333.33, Cent(G("fgDis")(10, 2)))
+                   ' interest up to 01.03.2021: 4,793.32 settled, then 60,000.04 for 14, 56,666.71 for 30
+                   ' and 53,333.38 for 16 days at 6 % since the last settlement on 01.01.2021
+                   Quartalszinsen(40, 0)
+                   F.Disagio.Value = 5
+                   F.RadioButton5.Checked = True
+                   F.Zinsbindungsdatum.Value = "01.01.2023"
+                   F.Ablösetermin.Value = "01.03.2021"
+                   Rechne("rb2", Sub(b) b.Combo6.SelectedIndex = 2)
+                   Assert.Equal(5358.88, Cent(G("fgDis")(6, 2)))
                End Sub)
     End Sub
 
@@ -343,6 +380,11 @@ Public Class VorfaelligkeitTests
                    z(1, 1) = "1.3.20"
                    Assert.Equal("01.03.2020", z(1, 1))
                    Assert.Same(z.Styles("white"), z.GetCellRange(1, 1, 1, 1).Style)
+                   ' a year of the tax table, from its first row on
+                   Dim st = G("fgSteu")
+                   st(1, 1) = "205"
+                   Assert.Equal("Geben Sie das Jahr vierstellig ein (z.B. 2005)", F.TTs.Text)
+                   Assert.Same(st.Styles("red"), st.GetCellRange(1, 1, 1, 1).Style)
                End Sub)
     End Sub
 
@@ -443,6 +485,24 @@ Public Class VorfaelligkeitTests
                                  End Sub)
                    ' 5,000 * 359 / 3,600 days, then 5,000 * 360 / 3,600
                    Assert.Equal({498.61, 500.0}, {Cent(G("fgRAP")(2, 6)), Cent(G("fgRAP")(3, 6))})
+                   ' month ends between yearly payments: each line with its own interest, the same
+                   ' whichever way the disagio is spread
+                   Quartalszinsen(2, 3)
+                   F.Disagio.Value = 5
+                   F.RadioButton4.Checked = True
+                   F.Zinsbindung.Value = 24
+                   Dim linear As List(Of Double) = Nothing
+                   For Each art In {1, 0}
+                       Rechne("rb3", Sub(b)
+                                         b.FirstAbgrenz_Datum.Value = "31.01.2020"
+                                         b.Combo2.SelectedIndex = 0
+                                         b.Combo3.SelectedIndex = art
+                                     End Sub)
+                       Dim rap = G("fgRAP")
+                       ZinsenJeStichtag(rap)
+                       Dim abgegrenzt = Enumerable.Range(2, rap.Rows.Count - 2).Select(Function(r) Cent(rap(r, 3))).ToList()
+                       If linear Is Nothing Then linear = abgegrenzt Else Assert.Equal(linear, abgegrenzt)
+                   Next
                End Sub)
     End Sub
 
@@ -469,6 +529,15 @@ Public Class VorfaelligkeitTests
                    Dim st = G("fgSt")
                    ' 6,000 * 359 / 360 of 2020 at the rate of 2020 (30 %)
                    Assert.Equal({5983.33, 30.0}, {Cent(st(2, 4)), Cent(st(2, 11))})
+                   ' paid off on 15.06.2022: the years together carry the plan's interest, no more
+                   Quartalszinsen(41, 0)
+                   F.RadioButton3.Checked = True
+                   F.combo10.SelectedIndex = 1
+                   G("fgSteu")(1, 1) = "2020" : G("fgSteu")(1, 2) = "30"
+                   Rechne("rb6")
+                   st = G("fgSt")
+                   ZinsenJeStichtag(st)
+                   Assert.Equal(Kurz(4), Format(st(st.Rows.Count - 1, 4), "###,#0.00 €"))
                End Sub)
     End Sub
 
@@ -728,6 +797,12 @@ Public Class VorfaelligkeitTests
                    F.AusschneidenToolStripMenuItem.PerformClick()
                    Ui.Wait(300)
                    Assert.Equal("", F.Bezeichnung.Text)
+                   ' after the notes, Enter goes on to the next field again
+                   F.QE.Focus()
+                   F.Bezeichnung.Focus()
+                   Ui.Xdo("key Return")
+                   Ui.Wait(300)
+                   Assert.False(F.Bezeichnung.Focused)
                End Sub)
     End Sub
 
