@@ -215,6 +215,7 @@ Public Class BerechnenButton
         ' Aktion runs again because the accrual date may have been edited since the last check.
         Aktion()
         If datok = True Then
+            perKnopf = True
             Me.Close()
         End If
     End Sub
@@ -222,6 +223,7 @@ Public Class BerechnenButton
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         ' Closes the dialog with -1 instead of a calculation code.
         BerechnenAktion = -1
+        perKnopf = True
         Me.Close()
     End Sub
     ''' <summary>
@@ -239,6 +241,18 @@ Public Class BerechnenButton
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' Closes the dialog with -2 instead of a calculation code.
         BerechnenAktion = -2
+        perKnopf = True
         Me.Close()
+    End Sub
+
+    ''' <summary>
+    ''' True while one of the dialog's own buttons closes it. Closing it any other way (e.g. its
+    ''' title-bar button) cancels like Abbrechen.
+    ''' </summary>
+    Private perKnopf As Boolean
+
+    Private Sub Berechnen_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        If Not perKnopf Then BerechnenAktion = 0
+        perKnopf = False
     End Sub
 End Class

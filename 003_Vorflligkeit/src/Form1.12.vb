@@ -91,7 +91,8 @@ Partial Public Class Form1
     End Sub
     Private Sub fgzins_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgzins.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        ' The changed cell is checked, wherever the cursor is; row 0 holds the headers.
+        If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fgzins.Item(e.Row, e.Col)) > 0 Then
                     ' Only the formats in zulässig are accepted, read with the current culture. On
@@ -195,7 +196,7 @@ Partial Public Class Form1
     Private Sub fgstilg_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgstilg.CellChanged
         ' Date checks and the Einmalig rule in this grid run only while EditorAn is set.
         If EditorAn Then
-            If e.Col = 1 Then
+            If e.Col = 1 And e.Row > 0 Then
                 Try
                     If Len(fgstilg.Item(e.Row, e.Col)) > 0 Then
                         loctoParseExact = Date.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
@@ -302,7 +303,7 @@ Partial Public Class Form1
     End Sub
     Private Sub fggebühr_cellchanged(sender As Object, e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fggebühr.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fggebühr.Item(e.Row, e.Col)) > 0 Then
                     loctoParseExact = Date.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)

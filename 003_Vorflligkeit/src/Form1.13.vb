@@ -7,7 +7,7 @@ Partial Public Class Form1
 
     Private Sub fgrate_cellchanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgrate.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
                 ' An empty cell is not checked and keeps its current style.
                 If Len(fgrate(e.Row, e.Col)) > 0 Then
@@ -128,7 +128,7 @@ Partial Public Class Form1
 
     Private Sub fgAusz_cellchanged(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.RowColEventArgs) Handles fgAusz.CellChanged
         If EditorAn = False Then Exit Sub
-        If e.Col = 1 Then
+        If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fgAusz(e.Row, e.Col)) > 0 Then
                     loctoParseExact = Date.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)

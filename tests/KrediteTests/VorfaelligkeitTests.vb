@@ -123,6 +123,7 @@ Public Class VorfaelligkeitTests
                    Assert.StartsWith("Fehler: ", StartBoxes(1))
                    Assert.Equal("Kredite - Vorfälligkeitsentschädigungen und mehr  - ALLEVIO", F.Text)
                    Assert.Equal(8, F.TabC.TabCount)
+                   Assert.Equal({"Datum", "Datum", "Datum", "Datum", "Datum", "Jahr", ""}, {G("fgzins")(0, 1), G("fgstilg")(0, 1), G("fggebühr")(0, 1), G("fgrate")(0, 1), G("fgAusz")(0, 1), G("fgSteu")(0, 1), F.TTs.Text})
                    Assert.Equal(13, G("fgWZins").Rows.Count)
                    Assert.Equal("11 Jahre", G("fgWZins")(12, 1))
                    Assert.Equal("= Kreditablösungsbetrag", G("fgErgebnisKurz")(17, 1))
