@@ -262,6 +262,10 @@ Partial Public Class Form1
             If EG.Item(320, 2) <> "" Then
                 QE.Text = EG.Item(320, 2)
             End If
+        Catch ex As Exception
+            TTs.Text = fehlertext
+        Finally
+            ' Also after a cell that fails to convert and leaves the fields part-filled.
             öffnenstart = False
             openmoken = False
             datenänderung = False
@@ -270,16 +274,6 @@ Partial Public Class Form1
             Call ausblenden()
             ' The form only receives Form1_Keydown while KeyPreview is True.
             KeyPreview = True
-            Cursor = Cursors.Default
-        Catch ex As Exception
-            ' A cell that fails to convert leaves the fields part-filled; the flags, hiding and
-            ' key preview are set as after a full load.
-            öffnenstart = False
-            openmoken = False
-            datenänderung = False
-            Call ausblenden()
-            KeyPreview = True
-            TTs.Text = fehlertext
             Cursor = Cursors.Default
         End Try
     End Sub
