@@ -22,9 +22,9 @@ Partial Class Form1
         Me.components = New System.ComponentModel.Container()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
-        Me.RatensparenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.EndkapitalToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
-        Me.AnfangskapitalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.KrediteToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.MehrkreditrechnerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.EinzelkreditrechnerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EndeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.BeendenToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem()
@@ -43,33 +43,33 @@ Partial Class Form1
         'MenuStrip1
         '
         Me.MenuStrip1.BackColor = System.Drawing.Color.FromArgb(CType(CType(208, Byte), Integer), CType(CType(223, Byte), Integer), CType(CType(226, Byte), Integer))
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.RatensparenToolStripMenuItem, Me.EndeToolStripMenuItem, Me.ToolStripMenuItem2, Me.UpdateToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.KrediteToolStripMenuItem, Me.EndeToolStripMenuItem, Me.ToolStripMenuItem2, Me.UpdateToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(532, 24)
         Me.MenuStrip1.TabIndex = 55
         Me.MenuStrip1.Text = "MenuStrip1"
         '
-        'RatensparenToolStripMenuItem
+        'KrediteToolStripMenuItem
         '
-        Me.RatensparenToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.EndkapitalToolStripMenuItem1, Me.AnfangskapitalToolStripMenuItem})
-        Me.RatensparenToolStripMenuItem.Name = "RatensparenToolStripMenuItem"
-        Me.RatensparenToolStripMenuItem.Size = New System.Drawing.Size(56, 20)
-        Me.RatensparenToolStripMenuItem.Text = "Kredite"
+        Me.KrediteToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.MehrkreditrechnerToolStripMenuItem, Me.EinzelkreditrechnerToolStripMenuItem})
+        Me.KrediteToolStripMenuItem.Name = "KrediteToolStripMenuItem"
+        Me.KrediteToolStripMenuItem.Size = New System.Drawing.Size(56, 20)
+        Me.KrediteToolStripMenuItem.Text = "Kredite"
         '
-        'EndkapitalToolStripMenuItem1
+        'MehrkreditrechnerToolStripMenuItem
         '
-        Me.EndkapitalToolStripMenuItem1.Name = "EndkapitalToolStripMenuItem1"
-        Me.EndkapitalToolStripMenuItem1.Size = New System.Drawing.Size(446, 22)
-        Me.EndkapitalToolStripMenuItem1.Text = "Einzel- und Mehrkreditrechner - Tilgungskomponenten"
-        Me.EndkapitalToolStripMenuItem1.ToolTipText = "Berechnet das Endkapital zu einem vorgegebenen Zeitpunkt"
+        Me.MehrkreditrechnerToolStripMenuItem.Name = "MehrkreditrechnerToolStripMenuItem"
+        Me.MehrkreditrechnerToolStripMenuItem.Size = New System.Drawing.Size(446, 22)
+        Me.MehrkreditrechnerToolStripMenuItem.Text = "Einzel- und Mehrkreditrechner - Tilgungskomponenten"
+        Me.MehrkreditrechnerToolStripMenuItem.ToolTipText = "Berechnet das Endkapital zu einem vorgegebenen Zeitpunkt"
         '
-        'AnfangskapitalToolStripMenuItem
+        'EinzelkreditrechnerToolStripMenuItem
         '
-        Me.AnfangskapitalToolStripMenuItem.Name = "AnfangskapitalToolStripMenuItem"
-        Me.AnfangskapitalToolStripMenuItem.Size = New System.Drawing.Size(446, 22)
-        Me.AnfangskapitalToolStripMenuItem.Text = "Einzelkreditrechner - Vorfälligkeitsentschädigungen - Disagio - Steuern"
-        Me.AnfangskapitalToolStripMenuItem.ToolTipText = "Berechnet das Startkapital, das benötigt wird, um das vorgegebene Endvermögen zu " & _
+        Me.EinzelkreditrechnerToolStripMenuItem.Name = "EinzelkreditrechnerToolStripMenuItem"
+        Me.EinzelkreditrechnerToolStripMenuItem.Size = New System.Drawing.Size(446, 22)
+        Me.EinzelkreditrechnerToolStripMenuItem.Text = "Einzelkreditrechner - Vorfälligkeitsentschädigungen - Disagio - Steuern"
+        Me.EinzelkreditrechnerToolStripMenuItem.ToolTipText = "Berechnet das Startkapital, das benötigt wird, um das vorgegebene Endvermögen zu " & _
     "einem vorgegebenen Zeitpunkt bei vorgegebenen Sparraten zu erreichen."
         '
         'EndeToolStripMenuItem
@@ -179,9 +179,9 @@ Partial Class Form1
 
     End Sub
     Friend WithEvents MenuStrip1 As System.Windows.Forms.MenuStrip
-    Friend WithEvents RatensparenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents EndkapitalToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents AnfangskapitalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents KrediteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MehrkreditrechnerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EinzelkreditrechnerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EndeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BeendenToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents GroupBox1 As System.Windows.Forms.GroupBox

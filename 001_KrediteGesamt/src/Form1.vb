@@ -19,7 +19,7 @@ Public Class Form1
         System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "KreditrechnerB.exe"))
     End Sub
 
-    Private Sub EndkapitalToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles EndkapitalToolStripMenuItem1.Click
+    Private Sub MehrkreditrechnerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MehrkreditrechnerToolStripMenuItem.Click
         System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "KreditrechnerB.exe"))
     End Sub
 
@@ -30,7 +30,7 @@ Public Class Form1
         System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Vorfälligkeit.exe"))
     End Sub
 
-    Private Sub AnfangskapitalToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AnfangskapitalToolStripMenuItem.Click
+    Private Sub EinzelkreditrechnerToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles EinzelkreditrechnerToolStripMenuItem.Click
         System.Diagnostics.Process.Start(System.IO.Path.Combine(My.Application.Info.DirectoryPath, "Vorfälligkeit.exe"))
     End Sub
 

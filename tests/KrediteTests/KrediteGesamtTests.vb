@@ -39,13 +39,13 @@ Public Class KrediteGesamtTests
     <Fact>
     Public Sub MultiCreditButtonAndItem_StartKreditrechnerB()
         AssertStarts("KreditrechnerB.exe", Sub(f) f.Button11.PerformClick())
-        AssertStarts("KreditrechnerB.exe", Sub(f) f.EndkapitalToolStripMenuItem1.PerformClick())
+        AssertStarts("KreditrechnerB.exe", Sub(f) f.MehrkreditrechnerToolStripMenuItem.PerformClick())
     End Sub
 
     <Fact>
     Public Sub SingleCreditButtonAndItem_StartVorfaelligkeit()
         AssertStarts("Vorfälligkeit.exe", Sub(f) f.Button12.PerformClick())
-        AssertStarts("Vorfälligkeit.exe", Sub(f) f.AnfangskapitalToolStripMenuItem.PerformClick())
+        AssertStarts("Vorfälligkeit.exe", Sub(f) f.EinzelkreditrechnerToolStripMenuItem.PerformClick())
     End Sub
 
     <Fact>
