@@ -118,7 +118,7 @@ Partial Public Class Form1
         speichern()
     End Sub
     Private Sub NeuToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NeuToolStripMenuItem.Click
-        neuStepA()
+        neueDatei()
     End Sub
 
     ''' <summary>

@@ -6,7 +6,7 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     Private Sub ToolStripButtonNeu_Click(sender As Object, e As EventArgs) Handles ToolStripButtonNeu.Click
-        neuStepA()
+        neueDatei()
     End Sub
 
     Private Sub P_Click(sender As Object, e As EventArgs) Handles p.Click

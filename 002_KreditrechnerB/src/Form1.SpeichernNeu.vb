@@ -58,7 +58,7 @@ Partial Public Class Form1
     '################################################################################
     'Eingabemaske neu anzeigen
     'bestimmte Objekte leeren
-    Private Sub neuStepA()
+    Private Sub neueDatei()
         Try
             ' With the name cleared, the next speichern falls through to speichernunter and asks
             ' for a new file.
