@@ -40,10 +40,10 @@ Partial Public Class Form1
 
     Private Sub ÖffnenToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ÖffnenToolStripMenuItem.Click
         KNr = 0
-        openmaker()
+        öffnenDialog()
 
     End Sub
-    Private Sub openmaker()
+    Private Sub öffnenDialog()
         Try
             OpenFileDialog1.Filter = "Kreditdateien (*.PKR)|*.PKR"
             If OpenFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -57,13 +57,13 @@ Partial Public Class Form1
                     TTs.Text = "Kein zulässiger Dateityp. Nur Dateien mit " &
                         "der Endung .PKR sind zulässig."
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
-                    ' openmoken stays False on a rejected type or a cancelled dialog; only a file
+                    ' öffnenOK stays False on a rejected type or a cancelled dialog; only a file
                     ' that passes this check sets it True.
-                    openmoken = False
+                    öffnenOK = False
                     Exit Sub
                 End If
                 TTs.BackColor = Color.Empty
-                openmoken = True
+                öffnenOK = True
                 EG.LoadGrid(OpenFileDialog1.FileName, C1.Win.C1FlexGrid.FileFormatEnum.TextComma, C1.Win.C1FlexGrid.FileFlags.AsDisplayed, System.Text.Encoding.Default)
 
                 Dateiname = OpenFileDialog1.FileName
@@ -100,7 +100,7 @@ Partial Public Class Form1
                 TabC.SelectedIndex = 0
 
             Else
-                openmoken = False
+                öffnenOK = False
             End If
         Catch
             TTs.Text = fehlertext

@@ -85,7 +85,7 @@ Partial Public Class Form1
     Dim tk As ComboBox
     Dim tc As CheckBox
     Dim öffnenstart As Boolean
-    Dim openmoken As Boolean
+    Dim öffnenOK As Boolean
     Dim Groupname As String
     Dim Knotenindex As Integer
     Dim TabArt As Integer                   '20.3.2019 Wert aus _Tabtype

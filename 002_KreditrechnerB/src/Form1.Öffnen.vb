@@ -216,11 +216,11 @@ Partial Public Class Form1
                 End If
             End If
 
-            If openmoken = True Then
+            If öffnenOK = True Then
                 Tree.SelectedNode = Tree.Nodes(0)
             End If
             öffnenstart = False
-            openmoken = False
+            öffnenOK = False
             ' Cleared only after every control has been filled, so the restored values are the
             ' unchanged baseline.
             datenänderung = False
