@@ -32,14 +32,14 @@ Partial Public Class Form1
                         combo5.Enabled = True   'vorschüssig nachschüssig
 
                     Case Else   'während der Zinsbindungsfrist
-                        ' Checking RadioButton1 runs RBA through its CheckedChanged handler, so
-                        ' the repayment field is enabled and then set to 0.
+                        ' Checking RadioButton1 runs Tilgungsfelder_freigeben through its CheckedChanged
+                        ' handler, so the repayment field is enabled and then set to 0.
                         RadioButton1.Checked = True
                         Tzins.Value = 0
                         GroupBox3.Enabled = False
                         ' RadioButton3 is about to be disabled, so a checked RadioButton3 is first
-                        ' moved to RadioButton4. rbb then runs and enables the month field for the
-                        ' fixed-interest period.
+                        ' moved to RadioButton4. Zinsbindungsfelder_freigeben then runs and enables the
+                        ' month field for the fixed-interest period.
                         If RadioButton3.Checked = True Then
                             RadioButton4.Checked = True
                             RadioButton3.Checked = False
@@ -130,15 +130,15 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton6_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton6.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     ''' <summary>
@@ -147,7 +147,7 @@ Partial Public Class Form1
     ''' the current state, so the second call gives the same result. If no button is checked,
     ''' nothing changes.
     ''' </summary>
-    Private Sub RBA()    '####################################NEU
+    Private Sub Tilgungsfelder_freigeben()    '####################################NEU
         Try
             If RadioButton1.Checked = True Then ' Durchschnittliche Tilgung
                 Tzins.Enabled = True       ' Tilgung eingeben
@@ -174,22 +174,22 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton3.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton4_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton4.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton5_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton5.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     ''' <summary>
     ''' Same scheme for the fixed-interest period. RadioButton3 keeps the period unchanged and locks
     ''' both inputs. RadioButton4 takes months, and RadioButton5 takes an end date.
     ''' </summary>
-    Private Sub rbb()    '####################################NEU
+    Private Sub Zinsbindungsfelder_freigeben()    '####################################NEU
         Try
             If RadioButton3.Checked = True Then ' unverändert
                 Zinsbindung.Enabled = False       ' Zinbindungsdauer eingeben
