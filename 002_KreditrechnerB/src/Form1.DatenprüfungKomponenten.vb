@@ -421,7 +421,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub ToolStripExcel_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ToolStripExcel.Click
-        EXC()
+        Exceltabelle_erstellen()
     End Sub
 
 End Class

@@ -9,7 +9,7 @@ Partial Public Class Form1
     ''' Builds the Excel header and footer in Excel's &amp;-code format, then exports the grid
     ''' chosen by Tableauart and Combo6 or Combo7 to Excel_Speicherort.
     ''' </summary>
-    Private Sub EXC()
+    Private Sub Exceltabelle_erstellen()
         ' The print headers take Kopfzeile again once the Excel codes are written.
         Dim Druckkopf As String = Kopfzeile
         Try
@@ -248,7 +248,7 @@ Partial Public Class Form1
     Private Sub drucken()
         Try
 
-            ' Rebuilds Fußzeile in the PrintGrid format. A footer left by EXC is in Excel code
+            ' Rebuilds Fußzeile in the PrintGrid format. A footer left by Exceltabelle_erstellen is in Excel code
             ' format, so this must run before PrintGrid.
             Druckformatierung() 'Aktualisierung für das Drucken 2014 03 03
             Dim pbei As System.Drawing.Printing.PrintDocument
@@ -384,7 +384,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' Builds Fußzeile for PrintGrid from the same fgVW switches as EXC, and keeps a copy without
+    ''' Builds Fußzeile for PrintGrid from the same fgVW switches as Exceltabelle_erstellen, and keeps a copy without
     ''' date and page in FußzeileB.
     ''' </summary>
     Private Sub Druckformatierung()
@@ -395,7 +395,7 @@ Partial Public Class Form1
 
             Fußzeile = ""
             If CStr(fgVW(14, 1)) <> "" Then
-                ' Unlike EXC, lines are joined with vbLf and carry no section code. When cell 14
+                ' Unlike Exceltabelle_erstellen, lines are joined with vbLf and carry no section code. When cell 14
                 ' is set, the footer therefore starts with an empty line.
                 Fußzeile = Fußzeile & vbLf & vztext
             End If
