@@ -9,7 +9,7 @@ Partial Public Class Form1
 
     ' ********************** Prozeduren für die Suche *******************************
 
-    Private Sub datenchcheck()
+    Private Sub datencheck()
         ' datenok is cleared first and set True only at the very end, so every early Exit Sub and
         ' every exception leaves it False.
         Try

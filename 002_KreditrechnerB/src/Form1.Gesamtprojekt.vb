@@ -72,7 +72,7 @@ Partial Public Class Form1
                 If Tree.Nodes(0).Nodes(0).Checked = True Then
                     KNr = 0
                     Call öffnen()
-                    Call datenchcheck()
+                    Call datencheck()
                     If datenok = False Then
                         Exit Sub
                     End If
@@ -95,7 +95,7 @@ Partial Public Class Form1
                 If Tree.Nodes(0).Nodes(1).Checked = True Then
                     KNr = 280
                     Call öffnen()
-                    Call datenchcheck()
+                    Call datencheck()
                     If datenok = False Then
                         Exit Sub
                     End If
@@ -119,7 +119,7 @@ Partial Public Class Form1
                 If Tree.Nodes(0).Nodes(2).Checked = True Then
                     KNr = 560
                     Call öffnen()
-                    Call datenchcheck()
+                    Call datencheck()
                     If datenok = False Then
                         Exit Sub
                     End If
@@ -138,7 +138,7 @@ Partial Public Class Form1
                 If Tree.Nodes(0).Nodes(3).Checked = True Then
                     KNr = 840
                     Call öffnen()
-                    Call datenchcheck()
+                    Call datencheck()
                     If datenok = False Then
                         Exit Sub
                     End If
@@ -157,7 +157,7 @@ Partial Public Class Form1
                 If Tree.Nodes(0).Nodes(4).Checked = True Then
                     KNr = 1120
                     Call öffnen()
-                    Call datenchcheck()
+                    Call datencheck()
                     If datenok = False Then
                         Exit Sub
                     End If

@@ -283,7 +283,7 @@ Partial Public Class Form1
             ' These KNr ranges match the Knotenindex groups used below: slots 0-4 are below 1400,
             ' 5-9 are 1400-2520, 10-14 are 2800-3400 and 15-19 are 3550-4150.
             If KNr < 1400 Then
-                datenchcheck()
+                datencheck()
                 Module1.Kopfzeile = combo1.Text & " " & Bezeichnung.Text
                 Rechenart = 1
 
