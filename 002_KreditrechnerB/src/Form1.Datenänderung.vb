@@ -375,7 +375,7 @@ zins.GotFocus, Disagio.GotFocus, Darlehensbetrag.GotFocus, _
     End Sub
 
 
-    Private Sub tabc_deselecting(sender As Object, e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabC.Selecting
+    Private Sub tabc_selecting(sender As Object, e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabC.Selecting
         ' Clears any red status colour left over from an earlier error on each tab switch.
         TTs.BackColor = Color.Empty
         If Me.TabC.SelectedIndex = 1 Then
