@@ -18,11 +18,11 @@ Partial Public Class Form1
                 If Len(fgInvE.Item(e.Row, e.Col)) > 0 Then
                     ' Same check as the remaining-loan table: exact formats only, then the cell is
                     ' rewritten in the culture's default form.
-                    loctoParseExact = DateTime.ParseExact(fgInvE.Item(e.Row, e.Col), _
+                    Prüfdatum = DateTime.ParseExact(fgInvE.Item(e.Row, e.Col), _
                     zulässig, _
                     CultureInfo.CurrentCulture, _
                     DateTimeStyles.None)
-                    fgInvE.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    fgInvE.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim c As C1.Win.C1FlexGrid.CellRange = fgInvE.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -195,13 +195,13 @@ Partial Public Class Form1
                         ' Input must match one of the formats in zulässig under the current
                         ' culture. Anything else goes to the Catch, which empties the cell and
                         ' marks it red.
-                        loctoParseExact = DateTime.ParseExact(fgRKredit.Item(e.Row, e.Col), _
+                        Prüfdatum = DateTime.ParseExact(fgRKredit.Item(e.Row, e.Col), _
                         zulässig, _
                         CultureInfo.CurrentCulture, _
                         DateTimeStyles.None)
                         ' The cell is rewritten in the culture's default date form, so every
                         ' stored date has one layout for sorting and IsDate.
-                        fgRKredit.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                        fgRKredit.Item(e.Row, e.Col) = CStr(Prüfdatum)
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
                         Dim c As C1.Win.C1FlexGrid.CellRange = fgRKredit.GetCellRange(e.Row, e.Col, e.Row, e.Col)

@@ -9,12 +9,12 @@ Partial Public Class Form1
         If e.Col <> 1 Or e.Row = 0 Then Exit Sub
         Try
             If Len(fgzins.Item(e.Row, e.Col)) > 0 Then
-                loctoParseExact = DateTime.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                Prüfdatum = DateTime.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
                 ' Writing the parsed value back changes the cell again, so the text produced by
                 ' CStr must itself parse with one of the zulässig formats, or a later parse clears
                 ' the cell. The Len check lets an emptied cell pass without a parse, and its
                 ' colour and status text stay unchanged.
-                fgzins.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                fgzins.Item(e.Row, e.Col) = CStr(Prüfdatum)
                 TTs.Text = ""
                 TTs.BackColor = Color.Empty
                 Dim range As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -151,8 +151,8 @@ Partial Public Class Form1
         If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fgstilg.Item(e.Row, e.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgstilg.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = DateTime.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgstilg.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim range As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -255,8 +255,8 @@ Partial Public Class Form1
         If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fggebühr.Item(e.Row, e.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fggebühr.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = DateTime.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fggebühr.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim range As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -366,8 +366,8 @@ Partial Public Class Form1
         If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fgrate.Item(e.Row, e.Col)) > 0 Then
-                    loctoParseExact = DateTime.ParseExact(fgrate.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgrate.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = DateTime.ParseExact(fgrate.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgrate.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim range As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)

@@ -75,11 +75,11 @@ Partial Public Class Form1
                     ' ParseExact accepts only the patterns in zulässig under the current culture,
                     ' and DateTimeStyles.None rejects leading or trailing spaces. Any mismatch
                     ' throws and ends up in the Catch below.
-                    loctoParseExact = DateTime.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    Prüfdatum = DateTime.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
                     ' The cell is rewritten through CStr, which gives the culture's short date and
                     ' drops a midnight time part. If this assignment raises CellChanged again, the
                     ' new text has to match a zulässig pattern too, or it would be cleared.
-                    fgAusz(e.Row, e.Col) = CStr(loctoParseExact)
+                    fgAusz(e.Row, e.Col) = CStr(Prüfdatum)
 
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
@@ -204,8 +204,8 @@ Partial Public Class Form1
                 Try
                     If Len(fgLVSz(e.Row, e.Col)) > 0 Then
 
-                        loctoParseExact = DateTime.ParseExact(fgLVSz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                        fgLVSz(e.Row, e.Col) = CStr(loctoParseExact)
+                        Prüfdatum = DateTime.ParseExact(fgLVSz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                        fgLVSz(e.Row, e.Col) = CStr(Prüfdatum)
 
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
@@ -323,8 +323,8 @@ Partial Public Class Form1
                 Try
                     If Len(fgInvZ(e.Row, e.Col)) > 0 Then
 
-                        loctoParseExact = DateTime.ParseExact(fgInvZ(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                        fgInvZ(e.Row, e.Col) = CStr(loctoParseExact)
+                        Prüfdatum = DateTime.ParseExact(fgInvZ(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                        fgInvZ(e.Row, e.Col) = CStr(Prüfdatum)
 
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty

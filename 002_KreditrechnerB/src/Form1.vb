@@ -23,11 +23,11 @@ Partial Public Class Form1
     ''' </summary>
     Dim i As Integer, j As Integer                  'FORNEXT
     ''' <summary>
-    ''' Date is a value type, so Datum, Zwidat and loctoParseExact start at Date.MinValue and can
+    ''' Date is a value type, so Datum, Zwidat and Prüfdatum start at Date.MinValue and can
     ''' never be Nothing. An unset date cannot be told apart from that minimum value.
     ''' </summary>
     Dim Datum As Date               'Datum
-    Dim Zwidat As Date, loctoParseExact As Date                'Zwischendatum
+    Dim Zwidat As Date, Prüfdatum As Date                'Zwischendatum
     Dim Kennung As Integer          'Kennung
     Dim Betrag As Single              'Betrag
     Dim Beschreibung As String      'Tabellentexte
