@@ -77,7 +77,7 @@ Module Module4
 
                 Case 1
                     Übernahmezinsdaten(fg, x)
-                    Konto1(fg, x)
+                    Zahlungbuchen(fg, x)
                     gültigerZinssatz(fg, x)
                     Zinstagerechnen(fg, x)
                     Zinsenrechnen(fg, x)
@@ -92,7 +92,7 @@ Module Module4
                     If (i = 1) Then
                         fg(i, 21) = 0
                     Else
-                        Konto1(fg, x)
+                        Zahlungbuchen(fg, x)
 
                     End If
                     gültigerZinssatz(fg, x)
@@ -101,7 +101,7 @@ Module Module4
                     KumulierteZinsenrechnen(fg, x)
                 Case 2
                     Übernahmezinsdaten(fg, x)
-                    Konto2(fg, x)
+                    Zinsenbuchen(fg, x)
                     gültigerZinssatz(fg, x)
                     Zinstagerechnen(fg, x)
                     Zinsenrechnen(fg, x)
@@ -117,7 +117,7 @@ Module Module4
     End Sub
 
 
-    Sub Konto1(ByRef fg As Object, ByVal x As Object)
+    Sub Zahlungbuchen(ByRef fg As Object, ByVal x As Object)
         ' i and j are shared by all subs. When i is 1, j keeps whatever the previous call left.
         If (i <> 1) Then
             j = i - 1
@@ -133,7 +133,7 @@ Module Module4
         runden(fg(i, 21), 2)
 
     End Sub
-    Sub Konto2(ByRef fg As Object, ByVal x As Object)
+    Sub Zinsenbuchen(ByRef fg As Object, ByVal x As Object)
         If (i <> 1) Then
             j = i - 1
         End If
@@ -175,7 +175,7 @@ Module Module4
 
     End Sub
     Sub gültigerZinssatz(ByRef fg As Object, ByVal x As Object)
-        ' A zero balance takes the credit branch. Konto1 or Konto2 must run first, since this
+        ' A zero balance takes the credit branch. Zahlungbuchen or Zinsenbuchen must run first, since this
         ' reads the new balance in column 21.
         If fg(i, 21) < 0 Then
             If Math.Abs(fg(i, 21)) < fg(i, 14) Then
@@ -313,7 +313,7 @@ Module Module4
         If (i <> 1) Then
             j = i - 1
         End If
-        ' The credited amount is the same figure that Konto2 added to the balance.
+        ' The credited amount is the same figure that Zinsenbuchen added to the balance.
         fg(i, 20) = fg(j, 19)
 
         runden(fg(i, 20), 2)
