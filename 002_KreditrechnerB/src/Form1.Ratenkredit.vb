@@ -349,7 +349,6 @@ Partial Public Class Form1
                             ' Catch below.
                             ausw = CInt(fgRKredit(i, 4))
                         End If
-                        Test = (fgRKredit(i, 3))
                         raterf = raterf + ausw
                     End If
                 Next i

@@ -71,9 +71,9 @@ Partial Public Class Form1
     Dim rechendatum As Date          'Zwischendatum für Kreditberechnung
     Dim KNr As Integer                         'Anzahl der Kredite
     ''' <summary>
-    ''' With no As clause, reply and Test are Object and can hold any type or Nothing.
+    ''' With no As clause, reply is Object and can hold any type or Nothing.
     ''' </summary>
-    Dim reply, Test
+    Dim reply
     Dim datenok As Boolean
     Dim Tableauart As Integer
     ''' <summary>

@@ -11,8 +11,6 @@ Module Module4
     Dim datu1, datu2 As Date
     Dim x As Byte
 
-    Dim Test
-
     Sub zinsstaffelrechnen(ByRef fg As C1.Win.C1FlexGrid.C1FlexGrid, ByVal x As Byte)
         With fg
             fg(0, 1) = "Datum"
@@ -122,13 +120,7 @@ Module Module4
         If (i <> 1) Then
             j = i - 1
         End If
-        Test = fg(j, 21)
-
-        Test = fg(i, 3)
-
         fg(i, 21) = fg(j, 21) + fg(i, 3)
-
-        Test = fg(i, 21)
 
         runden(fg(i, 21), 2)
 
