@@ -9,8 +9,8 @@ Partial Public Class Form1
     '*************************************************
     ' minor: Verbesserungen ohne neue Funktionen,
     ' major: neue Funktion / Major release, 
-    ' build: Anzahl Arbitraries,
-    ' Revision: Programmergänzungen ohne Arbitraries
+    ' build: Anzahl Fehlerbehebungen,
+    ' Revision: Programmergänzungen ohne Fehlerbehebungen
     '
     ' Revision: 29.04.2020 Fehlermeldungen zeigen
     ' Build: 29.01.2018 1.0.0.3 Programmrevision für Excel2013

@@ -46,7 +46,7 @@ Partial Public Class Form1
                 End If
             End If
             ' Every key that gets this far flags the data as changed, including keys refused above
-            ' in columns 1 and 4; only the comma checks leave early. While öffnenstart is True,
+            ' in columns 1 and 2; only the comma checks leave early. While öffnenstart is True,
             ' nothing is flagged.
             If öffnenstart = False Then
                 ausblenden()

@@ -9,20 +9,20 @@ Partial Public Class Form1
 #End Region
 
 #Region "Felder"
-    ' Ich erstelle ein Feld mit Strings, die sagen, welche Typen von Büchen für den Konvertierter er aktzeptiert.
+    ' Ich erstelle ein Feld mit Strings, die sagen, welche Datumsformate der Konverter akzeptiert.
     Dim zulässig As String() = {"ddMMyyyy", "ddMMyy", "dd.MM.yy", "dd.MM.yyyy",
                                 "d.M.yyyy", "d.M.yy", "dd.M.yyyy",
                                 "dd.M.yy", "d.MM.yyyy", "d.MM.yy"}
 
-    ''' <summary> Dieses Feld bewährt die Beeddingung der letzten Rückzahlung. </summary>
+    ''' <summary> Dieses Feld bewahrt das Datum der letzten Rückzahlung. </summary>
     Dim enddatum As String = ""
 
-    ''' <summary> Dieses Feld nimmt den Zustand angeht, ob das Ergebnis des KZ oder des E-Zinses angefragt worden ist. </summary>
+    ''' <summary> Dieses Feld hält fest, ob das Gesamtprojekt berechnet worden ist. </summary>
     Dim GesRechnen As Boolean = False
 
-    ''' <summary> Auf diesem Grid, werden alle Sachen angezeigt, die die Rückzahlungen betretten. </summary>
+    ''' <summary> Auf diesem Grid, werden alle Sachen angezeigt, die die Rückzahlungen betreffen. </summary>
     Dim fgR As New C1FlexGrid
-    ''' <summary> Auf diesem Grid, werden alle Sachen angezeigt, die das KZ betretten. </summary>
+    ''' <summary> Auf diesem Grid, werden alle Sachen angezeigt, die das KZ betreffen. </summary>
     Dim fgKZ As New C1FlexGrid
     ''' <summary> Auf diesem Grid, wird der E-Zins angezeigt. </summary>
     Dim fgeffzins As New C1FlexGrid

@@ -62,7 +62,7 @@ Partial Public Class Form1
                 End If
                 datenänderung = False
 
-                ' The record active on entry is kept here and reopened at 531. Otherwise the form
+                ' The record active on entry is kept here and reopened at the end. Otherwise the form
                 ' would stay on the last merged component.
                 KNrhilf = KNr
                 ' Each checked node loads a fixed KNr through öffnen. Its check and calculation
@@ -475,7 +475,7 @@ Partial Public Class Form1
                 Next
 
                 ' ergebniskurz sees the unsorted merged rows. Cells (3,2) and (8,2) of
-                ' fgErgebnisKurz are overwritten at 524 and 525 with the total payment and the
+                ' fgErgebnisKurz are overwritten further down with the total payment and the
                 ' final balance.
                 Call ergebniskurz(fghilf)
 
@@ -512,8 +512,8 @@ Partial Public Class Form1
                 Next
                 Woche = 0
                 For i = 1 To fghilf.Rows.Count - 1
-                    ' Only rows with a non-zero code are copied, and Woche counts just those. Row
-                    ' 509 then trims the grid to the compacted length.
+                    ' Only rows with a non-zero code are copied, and Woche counts just those. After
+                    ' the loop the grid is trimmed to the compacted length.
                     If fghilf(i, 3) <> 0 Then
                         Woche = Woche + 1
                         fggestilgplan(Woche, 1) = fghilf(i, 2)
@@ -527,7 +527,7 @@ Partial Public Class Form1
                             fggestilgplan(Woche, 3) = fghilf(i, 4)
                         End If
                         fggestilgplan(Woche, 4) = fghilf(i, 5) + fghilf(i, 20)
-                        ' Rows with code 8 or 9 are left out of the total payment. At 512 they
+                        ' Rows with code 8 or 9 are left out of the total payment. Further down they
                         ' also leave the balance unchanged.
                         If fggestilgplan(Woche, 2) <> 8 And fggestilgplan(Woche, 2) <> 9 Then
                             gesanfang = gesanfang + fggestilgplan(Woche, 4)
@@ -544,7 +544,7 @@ Partial Public Class Form1
                     End If
                 Next
                 fggestilgplan.Rows.Count = Woche + 1
-                ' The balance at 514 reads the previous row, so it must be computed after this
+                ' The balance below reads the previous row, so it must be computed after this
                 ' sort by date (column 1) and then code (column 2).
                 fggestilgplan.Sort(SortFlags.Ascending, 1, 2)
                 For Woche = 1 To fggestilgplan.Rows.Count - 1

@@ -173,7 +173,7 @@ Partial Public Class Form1
                         unterschreitung = letzrate - ((RAnzahl.Value - 1) * Laufrate)
                         runden(unterschreitung, 2)
                         'Fall oR
-                    Case 1 ' Aufrunden vom Benutzer eingestellte Gr0`e
+                    Case 1 ' Aufrunden vom Benutzer eingestellte Größe
                         ' When the step is 1 and the rate is already whole, nothing is rounded and
                         ' the values from above stay.
                         If Laufrate <> Fix(Laufrate) Or combo10.SelectedIndex <> 0 Then
@@ -194,7 +194,7 @@ Partial Public Class Form1
                             End If
                         End If
                         'Fall aR
-                    Case 2 ' Abrunden vom Benutzer eingestellte Gr0`e
+                    Case 2 ' Abrunden vom Benutzer eingestellte Größe
                         If Laufrate <> Fix(Laufrate) Or combo10.SelectedIndex <> 0 Then
                             senden = rundbetrag * Fix(Laufrate / rundbetrag)
                             neuMonatsrate = senden
