@@ -119,11 +119,11 @@ Partial Public Class Form1
                             fgS.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
 
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fgS)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fgS)
 
 
-                        cell.Save(1)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
 
                     ElseIf Combo6.SelectedIndex = 1 Then
@@ -141,9 +141,9 @@ Partial Public Class Form1
                         For Zaehler = fg.Cols.Fixed To fg.Cols.Count - 1
                             fg.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fg)
-                        cell.Save(1)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fg)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
 
                     ElseIf Combo6.SelectedIndex = 2 Then
@@ -160,9 +160,9 @@ Partial Public Class Form1
                         For Zaehler = fgD.Cols.Fixed To fgD.Cols.Count - 1
                             fgD.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fgD)
-                        cell.Save(1)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fgD)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 3 Then
                         fg.Select(0, 0, 0, 0)
@@ -178,9 +178,9 @@ Partial Public Class Form1
                             fg.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
 
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fg)
-                        cell.Save(1)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fg)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
                     End If
 
@@ -201,9 +201,9 @@ Partial Public Class Form1
                             fggestilgplan.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
 
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fggestilgplan)
-                        cell.Save(1)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fggestilgplan)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
                     Else
                         fgD.Select(0, 0, 0, 0)
@@ -220,9 +220,9 @@ Partial Public Class Form1
                             fgD.Cols(Zaehler).UserData = IIf(Zaehler Mod ZaehlerC = 0, "*", Nothing)
                         Next Zaehler
 
-                        Dim cell As FlexPdfCreator
-                        cell = New FlexPdfCreator(fgD)
-                        cell.Save(1)
+                        Dim pdf As FlexPdfCreator
+                        pdf = New FlexPdfCreator(fgD)
+                        pdf.Save(1)
                         Cursor = Cursors.Default
 
                     End If

@@ -15,9 +15,9 @@ Partial Public Class Form1
             fggestilgplan.Clear()
             Dim fghilf As C1FlexGrid
             Dim KNrhilf As Integer
-            Dim du_3 As Boolean = False
+            Dim markiert As Boolean = False
             Dim anzahllauf As Integer
-            Dim Woche As Integer
+            Dim Zeile As Integer
             Dim gesanfang As Double
             GesRechnen = True
             gesanfang = 0
@@ -29,12 +29,12 @@ Partial Public Class Form1
             For i = 0 To Tree.Nodes.Count - 1
                 For j = 0 To Tree.Nodes(i).Nodes.Count - 1
                     If Tree.Nodes(i).Nodes(j).Checked = True Then
-                        du_3 = True
+                        markiert = True
                         Exit For
                     End If
                 Next
             Next
-            If du_3 = False Then
+            If markiert = False Then
                 TTs.BackColor = Color.FromArgb(255, 160, 122)
                 TTs.Text = "Es muss für die Berechnung mindestens 1 Kredit oder Tilgungskomponente markiert sein: Checkbox ankreutzen"
                 Call ausblenden()
@@ -510,57 +510,57 @@ Partial Public Class Form1
                 For i = 3 To 10
                     fggestilgplan.Cols(i).Format = "##,##0.00"
                 Next
-                Woche = 0
+                Zeile = 0
                 For i = 1 To fghilf.Rows.Count - 1
-                    ' Only rows with a non-zero code are copied, and Woche counts just those. After
+                    ' Only rows with a non-zero code are copied, and Zeile counts just those. After
                     ' the loop the grid is trimmed to the compacted length.
                     If fghilf(i, 3) <> 0 Then
-                        Woche = Woche + 1
-                        fggestilgplan(Woche, 1) = fghilf(i, 2)
-                        fggestilgplan(Woche, 2) = fghilf(i, 3)
+                        Zeile = Zeile + 1
+                        fggestilgplan(Zeile, 1) = fghilf(i, 2)
+                        fggestilgplan(Zeile, 2) = fghilf(i, 3)
                         ' A positive column 20 is a residual debt settled in the same row. It is
                         ' added to both Zahlung and Tilgung, and the description is marked.
                         If fghilf(i, 20) > 0 Then
-                            fggestilgplan(Woche, 3) = fghilf(i, 4) + "+Restschuld"
+                            fggestilgplan(Zeile, 3) = fghilf(i, 4) + "+Restschuld"
 
                         Else
-                            fggestilgplan(Woche, 3) = fghilf(i, 4)
+                            fggestilgplan(Zeile, 3) = fghilf(i, 4)
                         End If
-                        fggestilgplan(Woche, 4) = fghilf(i, 5) + fghilf(i, 20)
+                        fggestilgplan(Zeile, 4) = fghilf(i, 5) + fghilf(i, 20)
                         ' Rows with code 8 or 9 are left out of the total payment. Further down they
                         ' also leave the balance unchanged.
-                        If fggestilgplan(Woche, 2) <> 8 And fggestilgplan(Woche, 2) <> 9 Then
-                            gesanfang = gesanfang + fggestilgplan(Woche, 4)
+                        If fggestilgplan(Zeile, 2) <> 8 And fggestilgplan(Zeile, 2) <> 9 Then
+                            gesanfang = gesanfang + fggestilgplan(Zeile, 4)
                         End If
-                        fggestilgplan(Woche, 5) = fghilf(i, 6)
-                        fggestilgplan(Woche, 6) = fghilf(i, 7)
-                        fggestilgplan(Woche, 7) = fghilf(i, 8)
+                        fggestilgplan(Zeile, 5) = fghilf(i, 6)
+                        fggestilgplan(Zeile, 6) = fghilf(i, 7)
+                        fggestilgplan(Zeile, 7) = fghilf(i, 8)
 
-                        fggestilgplan(Woche, 8) = fghilf(i, 15)
+                        fggestilgplan(Zeile, 8) = fghilf(i, 15)
 
-                        fggestilgplan(Woche, 9) = fghilf(i, 11) + fghilf(i, 20)
-                        fggestilgplan(Woche, 11) = fghilf(i, 29)
+                        fggestilgplan(Zeile, 9) = fghilf(i, 11) + fghilf(i, 20)
+                        fggestilgplan(Zeile, 11) = fghilf(i, 29)
 
                     End If
                 Next
-                fggestilgplan.Rows.Count = Woche + 1
+                fggestilgplan.Rows.Count = Zeile + 1
                 ' The balance below reads the previous row, so it must be computed after this
                 ' sort by date (column 1) and then code (column 2).
                 fggestilgplan.Sort(SortFlags.Ascending, 1, 2)
-                For Woche = 1 To fggestilgplan.Rows.Count - 1
-                    If fggestilgplan(Woche, 2) <> 8 And fggestilgplan(Woche, 2) <> 9 Then
-                        If Woche > 1 Then
+                For Zeile = 1 To fggestilgplan.Rows.Count - 1
+                    If fggestilgplan(Zeile, 2) <> 8 And fggestilgplan(Zeile, 2) <> 9 Then
+                        If Zeile > 1 Then
                             ' Restschuld = previous balance + Auszahlung + Disagio - Tilgung -
                             ' Gebühren. Example: 10,000.00 + 0 + 0 - 500.00 - 10.00 = 9,490.00.
-                            fggestilgplan(Woche, 10) = fggestilgplan(Woche - 1, 10) + fggestilgplan(Woche, 5) + fggestilgplan(Woche, 6) - fggestilgplan(Woche, 9) - fggestilgplan(Woche, 7)
+                            fggestilgplan(Zeile, 10) = fggestilgplan(Zeile - 1, 10) + fggestilgplan(Zeile, 5) + fggestilgplan(Zeile, 6) - fggestilgplan(Zeile, 9) - fggestilgplan(Zeile, 7)
                         Else
-                            fggestilgplan(Woche, 10) = fggestilgplan(Woche, 5) + fggestilgplan(Woche, 6) - fggestilgplan(Woche, 9) - fggestilgplan(Woche, 7)
+                            fggestilgplan(Zeile, 10) = fggestilgplan(Zeile, 5) + fggestilgplan(Zeile, 6) - fggestilgplan(Zeile, 9) - fggestilgplan(Zeile, 7)
                         End If
                     Else
                         ' Code 8/9 rows carry the previous balance forward. If such a row sorts
                         ' first, its Restschuld cell stays empty.
-                        If Woche > 1 Then
-                            fggestilgplan(Woche, 10) = fggestilgplan(Woche - 1, 10)
+                        If Zeile > 1 Then
+                            fggestilgplan(Zeile, 10) = fggestilgplan(Zeile - 1, 10)
                         End If
                     End If
                 Next

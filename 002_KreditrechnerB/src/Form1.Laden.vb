@@ -60,14 +60,14 @@ Partial Public Class Form1
         st_neu = fgzins.Styles.Add("white")
         st_neu.BackColor = System.Drawing.Color.White
 
-        Dim st_zins As C1.Win.C1FlexGrid.CellStyle
+        Dim st_stilg As C1.Win.C1FlexGrid.CellStyle
 
-        st_zins = fgstilg.Styles.Add("red")
-        st_zins.BackColor = System.Drawing.Color.OrangeRed
-        Dim st_neu_zins As C1.Win.C1FlexGrid.CellStyle
+        st_stilg = fgstilg.Styles.Add("red")
+        st_stilg.BackColor = System.Drawing.Color.OrangeRed
+        Dim st_neu_stilg As C1.Win.C1FlexGrid.CellStyle
 
-        st_neu_zins = fgstilg.Styles.Add("white")
-        st_neu_zins.BackColor = System.Drawing.Color.White
+        st_neu_stilg = fgstilg.Styles.Add("white")
+        st_neu_stilg.BackColor = System.Drawing.Color.White
 
         Dim st_gebühr As C1.Win.C1FlexGrid.CellStyle
 
