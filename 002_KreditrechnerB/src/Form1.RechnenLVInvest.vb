@@ -84,7 +84,7 @@ Partial Public Class Form1
                         If Monate = "Ei" Or Monate = "" Then
                             'Sonderzahlung
                             startzeile = fg.Rows.Count
-                            LVSonderZahlungsreihe(fg, CDate(fgLVSz.Item(i, 1)), CSng(fgLVSz.Item(i, 2)), "LV-Sonderrate", CStr((1)), CInt(Zkm), 1, 1, 0.0!, 0.0!, 9999999999999.0!, 0.0!, CStr(mindestlaufzeit), ultimo, False, startzeile, 8)
+                            LVSonderZahlungsreihe(fg, CDate(fgLVSz.Item(i, 1)), CSng(fgLVSz.Item(i, 2)), "LV-Sonderrate", "1", CInt(Zkm), 1, 1, 0.0!, 0.0!, 9999999999999.0!, 0.0!, CStr(mindestlaufzeit), ultimo, False, startzeile, 8)
                         Else
                             'Sonderzyklus
                             startzeile = fg.Rows.Count
@@ -225,7 +225,7 @@ Partial Public Class Form1
                             startzeile = fgtotal1.Rows.Count
                             ' ZkmZins is Nothing until a cycle row sets it, so CInt gives 0 for
                             ' one-off rows before that.
-                            Zahlungsreihe(fgtotal1, CDate(fgInvZ.Item(i, 1)), CSng(fgInvZ.Item(i, 2)), "Invest-Rate", CStr((1)), CInt(ZkmZins), 1, 1, 0.0!, 0.0!, 99999999999.0#, 0, CStr(InvAuszDatum.Value), 1, False, fgtotal1.Rows.Count, 1, 1, CDbl(Ausgabeaufschlag.Value))
+                            Zahlungsreihe(fgtotal1, CDate(fgInvZ.Item(i, 1)), CSng(fgInvZ.Item(i, 2)), "Invest-Rate", "1", CInt(ZkmZins), 1, 1, 0.0!, 0.0!, 99999999999.0#, 0, CStr(InvAuszDatum.Value), 1, False, fgtotal1.Rows.Count, 1, 1, CDbl(Ausgabeaufschlag.Value))
                         Else
                             ZkmZins = CInt(Trim(Mid(CStr(fgInvZ.Item(i, 3)), 1, 2)))
                             Zahlungsreihe(fgtotal1, CDate(fgInvZ.Item(i, 1)), CSng(fgInvZ.Item(i, 2)), "Invest-Rate", CStr(fgInvZ.Item(i, 4)), CInt(ZkmZins), 1, 1, 0.0!, 0.0!, 99999999999.0#, 0, CStr(InvAuszDatum.Value), 1, False, fgtotal1.Rows.Count, 1, 1, CDbl(Ausgabeaufschlag.Value))
@@ -240,7 +240,7 @@ Partial Public Class Form1
                 If Len(fgInvE.Item(i, 2)) > 0 And IsDate(fgInvE.Item(i, 1)) Then
                     startzeile = fgtotal1.Rows.Count
                     ' Withdrawals carry sign -1 and no issue surcharge.
-                    Zahlungsreihe(fgtotal1, CDate(fgInvE.Item(i, 1)), CSng(fgInvE.Item(i, 2)), "Entnahme", CStr((1)), CInt(ZkmZins), 1, 1, 0.0!, 0.0!, 99999999999.0#, -999999999.0#, CStr(InvAuszDatum.Value), 1, False, fgtotal1.Rows.Count, 1, -1, 0.0#)
+                    Zahlungsreihe(fgtotal1, CDate(fgInvE.Item(i, 1)), CSng(fgInvE.Item(i, 2)), "Entnahme", "1", CInt(ZkmZins), 1, 1, 0.0!, 0.0!, 99999999999.0#, -999999999.0#, CStr(InvAuszDatum.Value), 1, False, fgtotal1.Rows.Count, 1, -1, 0.0#)
                 Else
                     Exit For
                 End If
@@ -254,7 +254,7 @@ Partial Public Class Form1
             Dim Jahresende As Date
 
             Jahresende = CDate("31.12." & CStr(Year(CDate(fgInvZ.Item(1, 1)))))
-            Zinsterminreihe(fgtotal1, Jahresende, "Zinstermin", CStr(999999999), 12, 1, CStr(InvAuszDatum.Value), 1, fgtotal1.Rows.Count, 2)
+            Zinsterminreihe(fgtotal1, Jahresende, "Zinstermin", "999999999", 12, 1, CStr(InvAuszDatum.Value), 1, fgtotal1.Rows.Count, 2)
 
             ' This second sort interleaves the interest dates with the payments before the ledger
             ' is computed.
