@@ -6,7 +6,7 @@ Imports C1.win.C1FlexGrid.Util
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "A: Variablen und Konstanten"
+#Region "Variablen und Konstanten"
     '---------------------------------------------------------------------
 
 

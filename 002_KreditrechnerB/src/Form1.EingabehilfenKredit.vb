@@ -289,7 +289,7 @@ Partial Public Class Form1
     End Sub
 #End Region
 
-#Region "Zinsen"
+#Region "Raten"
     Public Sub fgrate_Keydown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles fgrate.KeyDown
         If e.KeyCode <> Keys.Delete Then Exit Sub
         For i = 1 To 3
