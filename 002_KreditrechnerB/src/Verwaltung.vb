@@ -60,7 +60,7 @@ Public Class Verwaltung
         Dim kz23 As Object = fgVW(23, 1), kz24 As Object = fgVW(24, 1)
         fgVW.Clear()
         fgVW(23, 1) = kz23 : fgVW(24, 1) = kz24
-        fgVW(1, 1) = ComboV1.SelectedIndex : Dim kz1 As Object = fgVW(1, 1)
+        fgVW(1, 1) = ComboV1.SelectedIndex
         fgVW(2, 1) = F1.Value
         fgVW(3, 1) = F2.Value
         fgVW(4, 1) = F3.Value
