@@ -346,11 +346,11 @@ Partial Public Class KreditrechnerBTests
                 f.Tree.Nodes(0).Nodes(0).Checked = True
                 f.Tree.Nodes(1).Nodes(2).Checked = True
                 Ui.Dateidialog(pfad)
-                f.SpeichernUnterToolStripMenuItem1.PerformClick()
+                f.SpeichernUnterToolStripMenuItem.PerformClick()
                 Assert.EndsWith(pfad, f.Text)
                 f.Tree.SelectedNode = f.Tree.Nodes(1).Nodes(2)
                 f.LVName.Text = "Rente" : f.LVRate.Value = 100
-                f.SpeichernUnterToolStripMenuItem.PerformClick()
+                f.SpeichernToolStripMenuItem.PerformClick()
                 f.NeuToolStripMenuItem.PerformClick()
                 Assert.Equal({"", "0", "False"}, {f.Bezeichnung.Text, f.Darlehensbetrag.Text, CStr(f.Tree.Nodes(0).Nodes(0).Checked)})
                 f.ÖffnenToolStripMenuItem.PerformClick()
