@@ -13,7 +13,7 @@ Partial Public Class Form1
         Try
             GroupBox2.Visible = False
             GroupBox6.Visible = False
-            p.Enabled = False
+            ToolStripDrucken.Enabled = False
             DruckenToolStripMenuItem1.Enabled = False
             Export.Enabled = False
             ToolStripExcel.Enabled = False
@@ -27,7 +27,7 @@ Partial Public Class Form1
         Try
             GroupBox2.Visible = True
             GroupBox6.Visible = True
-            p.Enabled = True
+            ToolStripDrucken.Enabled = True
             DruckenToolStripMenuItem1.Enabled = True
             Export.Enabled = True
             ToolStripExcel.Enabled = True
@@ -67,8 +67,7 @@ Partial Public Class Form1
                 EG.LoadGrid(OpenFileDialog1.FileName, C1.Win.C1FlexGrid.FileFormatEnum.TextComma, C1.Win.C1FlexGrid.FileFlags.AsDisplayed, System.Text.Encoding.Default)
 
                 Dateiname = OpenFileDialog1.FileName
-                ' This local p hides the toolbar button p inside this method. Tree options are
-                ' stored one per row from row 4401, so p is raised before each read.
+                ' Tree options are stored one per row from row 4401, so p is raised before each read.
                 Dim p As Integer = 4400
 
                 ' Parents and children are walked in tree order, so two parents with three

@@ -44,7 +44,7 @@ Partial Class Form1
         Me.ToolStripButtonNeu = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripButtonSpeichern = New System.Windows.Forms.ToolStripButton()
         Me.Berechnen = New System.Windows.Forms.ToolStripButton()
-        Me.p = New System.Windows.Forms.ToolStripButton()
+        Me.ToolStripDrucken = New System.Windows.Forms.ToolStripButton()
         Me.Export = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripExcel = New System.Windows.Forms.ToolStripButton()
         Me.sst = New System.Windows.Forms.StatusStrip()
@@ -400,7 +400,7 @@ Partial Class Form1
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonNeu, Me.ToolStripButtonSpeichern, Me.Berechnen, Me.p, Me.Export, Me.ToolStripExcel})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonNeu, Me.ToolStripButtonSpeichern, Me.Berechnen, Me.ToolStripDrucken, Me.Export, Me.ToolStripExcel})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(1190, 25)
@@ -423,11 +423,11 @@ Partial Class Form1
         Me.Berechnen.Name = "Berechnen"
         Me.Berechnen.Text = "Berechnen"
         '
-        'p
+        'ToolStripDrucken
         '
-        Me.p.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
-        Me.p.Name = "p"
-        Me.p.Text = "Drucken"
+        Me.ToolStripDrucken.DisplayStyle = System.Windows.Forms.ToolStripItemDisplayStyle.Text
+        Me.ToolStripDrucken.Name = "ToolStripDrucken"
+        Me.ToolStripDrucken.Text = "Drucken"
         '
         'Export
         '

@@ -35,7 +35,7 @@ Partial Class Form1
     Friend WithEvents RadioButton9 As System.Windows.Forms.RadioButton
     Friend WithEvents RadioButton8 As System.Windows.Forms.RadioButton
     Friend WithEvents Berechnen As System.Windows.Forms.ToolStripButton
-    Friend WithEvents p As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripDrucken As System.Windows.Forms.ToolStripButton
     Friend WithEvents ImageList1 As System.Windows.Forms.ImageList
     Friend WithEvents TaschenrechnerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents sst As System.Windows.Forms.StatusStrip

@@ -9,7 +9,7 @@ Partial Public Class Form1
         neueDatei()
     End Sub
 
-    Private Sub P_Click(sender As Object, e As EventArgs) Handles p.Click
+    Private Sub ToolStripDrucken_Click(sender As Object, e As EventArgs) Handles ToolStripDrucken.Click
         Drucken_Button.ShowDialog()
         If DruckenAktion = 1 Then
             Druckformatierung()

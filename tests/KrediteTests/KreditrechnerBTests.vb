@@ -398,7 +398,7 @@ Partial Public Class KreditrechnerBTests
                                                          End If
                                                      End Sub
                                        For Each wahl In {0, 1, 2, 3}
-                                           f.p.PerformClick()
+                                           f.ToolStripDrucken.PerformClick()
                                        Next
                                        f.DruckenToolStripMenuItem1.PerformClick()
                                        Assert.Equal({"Seite einrichten", "Plan", "Effektivzins", "Barwert", "Seite einrichten"}, gesehen)
@@ -723,7 +723,7 @@ Partial Public Class KreditrechnerBTests
                                        Dim bt = Tableau("fgBarwerttableau")
                                        For m = 0 To 4
                                            Module1.fgVW(20, 1) = CStr(m)
-                                           f.p.PerformClick()
+                                           f.ToolStripDrucken.PerformClick()
                                            ' the instalments run through the 29.02.2020
                                            Assert.EndsWith("5,00000%", bt(0, 6))
                                            Assert.Equal("Barwert  Annuitätendarlehen  bei 5% =" & Math.Round(CDbl(Last(bt, 8)), 2), Kopf(bt))
