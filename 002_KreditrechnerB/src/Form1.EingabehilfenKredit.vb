@@ -81,8 +81,6 @@ Partial Public Class Form1
     Public Sub fgstilg_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgstilg.KeyPressEdit
 
         Try
-            Dim KeyAscii As Object
-            KeyAscii = Asc(e.KeyChar)
             Dim p, i As Integer
             ' Datum
             If e.Col = 1 Then
@@ -206,8 +204,6 @@ Partial Public Class Form1
     End Sub
     Public Sub fggebühr_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fggebühr.KeyPressEdit
         Try
-            Dim KeyAscii As Object
-            KeyAscii = Asc(e.KeyChar)
             Dim p, i As Integer
             ' Datum
             If e.Col = 1 Then
@@ -303,8 +299,6 @@ Partial Public Class Form1
     End Sub
     Public Sub fgrate_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgrate.KeyPressEdit
         Try
-            Dim KeyAscii As Object
-            KeyAscii = Asc(e.KeyChar)
             Dim p, i As Integer
             ' Datum
             If e.Col = 1 Then

@@ -10,9 +10,7 @@ Partial Public Class Form1
     Public Sub fgAusz_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgAusz.KeyPressEdit
         Try
             Dim aktuell As Integer
-            Dim temp As Integer
 
-            Dim tt As Object = Asc(e.KeyChar)
             If e.Col = 1 Then
                 ' Date column: digits and dots, plus Delete (Chr(127)) and Backspace. Anything
                 ' else is swallowed by setting Handled and blanking KeyChar.
@@ -33,7 +31,6 @@ Partial Public Class Form1
                             e.KeyChar = Chr(0)
                             Exit Sub
                         End If
-                        temp = Len(inhalt)
                     ' Only one decimal comma is allowed per amount. inhalt is cleared on LeaveCell
                     ' and LostFocus, so this check sees only the cell being edited.
                     For aktuell = 0 To Len(inhalt) - 1
@@ -144,7 +141,6 @@ Partial Public Class Form1
     Public Sub fgLVSzKeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgLVSz.KeyPressEdit
         Try
             Dim aktuell As Integer
-            Dim temp As Integer
 
 
             If e.Col = 1 Then
@@ -162,7 +158,6 @@ Partial Public Class Form1
                             e.KeyChar = Chr(0)
                             Exit Sub
                         End If
-                        temp = Len(inhalt)
                     For aktuell = 0 To Len(inhalt) - 1
                         If inhalt.Substring(aktuell, 1) = "," Then
                             e.Handled = True
@@ -266,7 +261,6 @@ Partial Public Class Form1
     Public Sub fgInvZKeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgInvZ.KeyPressEdit
         Try
             Dim aktuell As Integer
-            Dim temp As Integer
 
 
             If e.Col = 1 Then
@@ -284,7 +278,6 @@ Partial Public Class Form1
                             e.KeyChar = Chr(0)
                             Exit Sub
                         End If
-                        temp = Len(inhalt)
                     For aktuell = 0 To Len(inhalt) - 1
                         If inhalt.Substring(aktuell, 1) = "," Then
                             e.Handled = True
@@ -387,7 +380,6 @@ Partial Public Class Form1
     Public Sub fgInvEKeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgInvE.KeyPressEdit
         Try
             Dim aktuell As Integer
-            Dim temp As Integer
 
 
             If e.Col = 1 Then
@@ -405,7 +397,6 @@ Partial Public Class Form1
                             e.KeyChar = Chr(0)
                             Exit Sub
                         End If
-                        temp = Len(inhalt)
                     For aktuell = 0 To Len(inhalt) - 1
                         If inhalt.Substring(aktuell, 1) = "," Then
                             e.Handled = True

@@ -285,8 +285,7 @@ Partial Public Class Form1
 
     Public Sub fgzins_KeyPressEdit(ByVal sender As Object, ByVal e As KeyPressEditEventArgs) Handles fgzins.KeyPressEdit
         Try
-            Dim zz, anz As Int32
-            Dim zeichencode As Object = Asc(e.KeyChar)
+            Dim zz As Int32
 
             ' Column 1 accepts digits, '.', DEL (127) and backspace (8); every other key is
             ' swallowed.
@@ -316,7 +315,6 @@ Partial Public Class Form1
                         e.KeyChar = ""
                         Exit Sub
                     End If
-                    anz = Len(inhalt)
                     For zz = 0 To Len(inhalt) - 1
                         If inhalt.Substring(zz, 1) = "," Then
                             e.Handled = True
