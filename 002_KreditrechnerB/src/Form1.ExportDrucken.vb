@@ -13,8 +13,6 @@ Partial Public Class Form1
         ' The print headers take Kopfzeile again once the Excel codes are written.
         Dim Druckkopf As String = Kopfzeile
         Try
-            Dim vztext As String
-            vztext = Dateiname
             Fußzeile = ""
             ' Cells 13 to 16 of column 1 in fgVW act as switches, while the text comes from
             ' Dateiname and rows 2, 11 and 16. Convert.ToString turns Nothing into "", so an empty
@@ -22,7 +20,7 @@ Partial Public Class Form1
             If Convert.ToString(fgVW(14, 1)) <> "" Then
                 ' "&L" opens the left section only when fgVW(14,1) is non-empty. Without it, Excel
                 ' puts the following text in the centre section.
-                Fußzeile = "&L" & vztext
+                Fußzeile = "&L" & Dateiname
             End If
             If Convert.ToString(fgVW(15, 1)) <> "" Then
                 Fußzeile = Fußzeile + vbCr + fgVW(2, 1)
@@ -390,14 +388,11 @@ Partial Public Class Form1
     Private Sub Druckformatierung()
         Try
 
-            Dim vztext As String
-            vztext = Dateiname
-
             Fußzeile = ""
             If CStr(fgVW(14, 1)) <> "" Then
                 ' Unlike Exceltabelle_erstellen, lines are joined with vbLf and carry no section code. When cell 14
                 ' is set, the footer therefore starts with an empty line.
-                Fußzeile = Fußzeile & vbLf & vztext
+                Fußzeile = Fußzeile & vbLf & Dateiname
             End If
             If CStr(fgVW(15, 1)) <> "" Then
                 Fußzeile = Fußzeile + vbLf + fgVW(2, 1)
