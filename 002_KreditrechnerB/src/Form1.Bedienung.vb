@@ -13,9 +13,9 @@ Partial Public Class Form1
 #End Region
 
     ''' <summary>
-    ''' Switches the first-rate inputs by repayment start. Indices 0 and 1 open all of them. Any
-    ''' other index, including -1 with nothing selected, ties the first rate to the interest start
-    ''' and locks those inputs. Errors only set the status text.
+    ''' Switches the settlement inputs by loan type. Indices 0 and 1 open all of them. Any
+    ''' other index, including -1 with nothing selected, ties repayment settlement to interest
+    ''' settlement and locks those inputs. Errors only set the status text.
     ''' </summary>
     Private Sub combo1_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles combo1.SelectedIndexChanged
 
@@ -23,15 +23,15 @@ Partial Public Class Form1
 
                 Select Case combo1.SelectedIndex
 
-                    Case 0, 1     'nur nach Zinsbindunsfrist - nach Vollendung der Tilgung
+                    Case 0, 1     'Annuitätendarlehen, Tilgungsdarlehen
                         GroupBox3.Enabled = True
                         RadioButton3.Enabled = True
-                        Combo4.Enabled = True     'Monat der ersten Rate
-                        Combo3.Enabled = True     'Jahr der ersten Rate
+                        Combo4.Enabled = True     'Zinsverrechnung
+                        Combo3.Enabled = True     'Tilgungsverrechnung
                         Tilgungsdatum.Enabled = True  'tatsächliches Datum der ersten Rate
-                        combo5.Enabled = True   'vorschüssig nachschüssig
+                        combo5.Enabled = True   'Zinsen bis Tilgungsbeginn
 
-                    Case Else   'während der Zinsbindungsfrist
+                    Case Else   'Festdarlehen
                         ' Checking RadioButton1 runs Tilgungsfelder_freigeben through its CheckedChanged
                         ' handler, so the repayment field is enabled and then set to 0.
                         RadioButton1.Checked = True
@@ -49,16 +49,16 @@ Partial Public Class Form1
                         ' Zinsdatum_lostfocus keep these copies in step.
                         Tilgungsdatum.Value = Zinsdatum.Value   'erstes Datum der Tilgung 
                         Tilgungsdatum.Enabled = False   'Datum Erste Tilgung
-                        ' Month and year both take Combo2's index directly, so they rely on items
+                        ' Both settlement intervals take Combo2's index directly, so they rely on items
                         ' at the same positions.
-                        Combo4.SelectedIndex = Combo2.SelectedIndex          'Monat der ersten Rate
-                        Combo3.SelectedIndex = Combo2.SelectedIndex       'Jahr der ersten Rate
-                        Combo4.Enabled = False       'Monat der ersten Rate
-                        Combo3.Enabled = False      'Jahr der ersten Rate
+                        Combo4.SelectedIndex = Combo2.SelectedIndex          'Zinsverrechnung
+                        Combo3.SelectedIndex = Combo2.SelectedIndex       'Tilgungsverrechnung
+                        Combo4.Enabled = False       'Zinsverrechnung
+                        Combo3.Enabled = False      'Tilgungsverrechnung
                         ' Index 0 is forced before the combo is locked, so a locked combo never
                         ' keeps another choice.
-                        combo5.SelectedIndex = 0       'vorschüssig nachschüssig
-                        combo5.Enabled = False   'vorschüssig nachschüssig
+                        combo5.SelectedIndex = 0       'Zinsen bis Tilgungsbeginn
+                        combo5.Enabled = False   'Zinsen bis Tilgungsbeginn
 
 
                 End Select
@@ -69,13 +69,13 @@ Partial Public Class Form1
         End Sub
 
     ''' <summary>
-    ''' The first rate follows Combo2 only in mode 2 of combo1. In the other modes the user's own
+    ''' The settlement intervals follow Combo2 only in mode 2 of combo1. In the other modes the user's own
     ''' choice stays.
     ''' </summary>
     Private Sub Combo2_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Combo2.SelectedIndexChanged
         If combo1.SelectedIndex = 2 Then
-            Combo4.SelectedIndex = Combo2.SelectedIndex          'Monat der ersten Rate
-            Combo3.SelectedIndex = Combo2.SelectedIndex       'Jahr der ersten Rate
+            Combo4.SelectedIndex = Combo2.SelectedIndex          'Zinsverrechnung
+            Combo3.SelectedIndex = Combo2.SelectedIndex       'Tilgungsverrechnung
 
         End If
     End Sub
