@@ -5,9 +5,9 @@ Imports System.Windows.Forms
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Suchprozeduren"
+#Region "Prüfprozeduren"
 
-    ' ********************** Prozeduren für die Suche *******************************
+    ' ********************** Prozeduren für die Datenprüfung *******************************
 
     Private Sub datencheck()
         ' datenok is cleared first and set True only at the very end, so every early Exit Sub and
