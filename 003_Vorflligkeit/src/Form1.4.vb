@@ -84,7 +84,7 @@ Partial Public Class Form1
         speichern()
     End Sub
     Private Sub NeuToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles NeuToolStripMenuItem.Click
-        neuStepA()
+        neueDatei()
     End Sub
     Private Sub BeendenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles BeendenToolStripMenuItem.Click
         End
@@ -96,7 +96,7 @@ Partial Public Class Form1
 
         Try
             Cursor = Cursors.WaitCursor
-            ' speichernunter sets this name after a save, and neuStepA clears it. An empty name
+            ' speichernunter sets this name after a save, and neueDatei clears it. An empty name
             ' skips all field loading, but QE and the flag resets below still run.
             If OpenFileDialog1.FileName <> "" Then
                 öffnenstart = True
@@ -312,7 +312,7 @@ Partial Public Class Form1
             MsgBox("Fehler: " & ex.Message)
         End Try
     End Sub
-    Private Sub neuStepA()
+    Private Sub neueDatei()
         Try
             Dateiname = ""
             OpenFileDialog1.FileName = ""

@@ -286,7 +286,7 @@ Partial Public Class Form1
 
     Private Sub ToolStripButtonNeu_Click(sender As Object, e As EventArgs) Handles ToolStripButtonNeu.Click
 
-        neuStepA()
+        neueDatei()
     End Sub
 
 
