@@ -38,9 +38,9 @@ Partial Public Class Form1
         End Try
     End Sub
     Private Sub ÖffnenToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles ÖffnenToolStripMenuItem.Click
-        openmaker()
+        öffnenDialog()
     End Sub
-    Private Sub openmaker()
+    Private Sub öffnenDialog()
         Try
             OpenFileDialog1.Filter = "Kreditdateien (*.PKR)|*.PKR"
             If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
@@ -51,13 +51,13 @@ Partial Public Class Form1
                 If UCase(s) <> ".PKR" Then
                     TTs.Text = "Kein zulässiger Dateityp. Nur Dateien mit der Endung .PKR sind zulässig."
                     TTs.BackColor = Color.FromArgb(255, 160, 122)
-                    ' openmoken stays False when the file type is rejected or the dialog is
+                    ' öffnenOK stays False when the file type is rejected or the dialog is
                     ' cancelled.
-                    openmoken = False
+                    öffnenOK = False
                     Exit Sub
                 End If
                 TTs.BackColor = Color.Empty
-                openmoken = True
+                öffnenOK = True
                 ' öffnen reads the file again from OpenFileDialog1.FileName, so the dialog must
                 ' still hold the chosen path when it is called.
                 EG.LoadGrid(OpenFileDialog1.FileName, FileFormatEnum.XmlSchema, FileFlags.IncludeFixedCells, System.Text.Encoding.Default)
@@ -65,7 +65,7 @@ Partial Public Class Form1
                 öffnen()
                 TabC.SelectedIndex = 0
             Else
-                openmoken = False
+                öffnenOK = False
             End If
         Catch ex As Exception
             MsgBox("Fehler: " & ex.Message)
@@ -267,7 +267,7 @@ Partial Public Class Form1
         Finally
             ' Also after a cell that fails to convert and leaves the fields part-filled.
             öffnenstart = False
-            openmoken = False
+            öffnenOK = False
             datenänderung = False
             ' After a load the result panels stay hidden and print and export stay disabled until
             ' einblenden runs.

@@ -81,7 +81,7 @@ Partial Public Class Form1
     Private tk As ComboBox 'Steuerelemente, die abgefragt werden 
     Private tc As CheckBox
     Private öffnenstart As Boolean
-    Private openmoken As Boolean
+    Private öffnenOK As Boolean
 
     Private Groupname As String
     Private Knotenindex As Integer
