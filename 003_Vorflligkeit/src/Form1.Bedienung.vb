@@ -54,7 +54,7 @@ Partial Public Class Form1
                     Tzins.Value = 0
                     GroupBox3.Enabled = False
                     ' RadioButton3 is unchecked before it is disabled, and checking RadioButton4
-                    ' runs rbb, which enables Zinsbindung.
+                    ' runs Zinsbindungsfelder_freigeben, which enables Zinsbindung.
                     If RadioButton3.Checked Then
                         RadioButton4.Checked = True
                         RadioButton3.Checked = False
@@ -100,15 +100,15 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton1.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton2.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton6_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton6.CheckedChanged
-        RBA()
+        Tilgungsfelder_freigeben()
     End Sub
 
     ''' <summary>
@@ -116,7 +116,7 @@ Partial Public Class Form1
     ''' so this runs twice per switch. It reads only the current state, so that does no harm. If no
     ''' button is checked, the enabled states stay as they were.
     ''' </summary>
-    Private Sub RBA()
+    Private Sub Tilgungsfelder_freigeben()
         Try
             If RadioButton1.Checked Then
                 Tzins.Enabled = True
@@ -139,22 +139,22 @@ Partial Public Class Form1
     End Sub
 
     Private Sub RadioButton3_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton3.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton4_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton4.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     Private Sub RadioButton5_CheckedChanged(sender As Object, e As EventArgs) Handles RadioButton5.CheckedChanged
-        rbb()
+        Zinsbindungsfelder_freigeben()
     End Sub
 
     ''' <summary>
     ''' The same pattern applies here. Only one of Zinsbindung and Zinsbindungsdatum is ever
     ''' enabled, and neither is enabled for RadioButton3.
     ''' </summary>
-    Private Sub rbb()
+    Private Sub Zinsbindungsfelder_freigeben()
         Try
 
             If RadioButton3.Checked Then
