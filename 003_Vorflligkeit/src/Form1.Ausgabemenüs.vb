@@ -244,20 +244,20 @@ Partial Public Class Form1
 #Region "Excel Export"
 
     ''' <summary>
-    ''' The toolbar button and the schedule menu item both go through EXC. Only the result export
-    ''' builds its own header and footer.
+    ''' The toolbar button and the schedule menu item both go through Exceltabelle_erstellen. Only
+    ''' the result export builds its own header and footer.
     ''' </summary>
     Private Sub ToolStripExcel_ButtonClick(sender As Object, e As EventArgs) Handles ToolStripExcel.ButtonClick
 
 
-        EXC()
+        Exceltabelle_erstellen()
 
 
     End Sub
 
     Private Sub TabelleToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles TabelleToolStripMenuItem1.Click
 
-        EXC()
+        Exceltabelle_erstellen()
 
     End Sub
 

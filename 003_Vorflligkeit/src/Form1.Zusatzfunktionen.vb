@@ -12,7 +12,7 @@ Partial Public Class Form1
     ''' settings grid fgVW and a header built for each table. Any exception ends the export and is
     ''' shown in a message box.
     ''' </summary>
-    Private Sub EXC()
+    Private Sub Exceltabelle_erstellen()
         ' Exceltabelle exportieren
         Try
             Dim Dateiname As String
