@@ -17,7 +17,7 @@ Partial Public Class Form1
     ''' exception caught at the end, leaves it False, so callers can read datenok to decide whether
     ''' a calculation may run.
     ''' </summary>
-    Private Sub datenchcheck()
+    Private Sub datencheck()
 
         Try
 

@@ -232,12 +232,12 @@ Partial Public Class Form1
     Private Sub AktivenKreditberechnen()
         Try
             Cursor = Cursors.WaitCursor
-            ' Moves focus off the input controls before datenchcheck reads their values.
+            ' Moves focus off the input controls before datencheck reads their values.
             ToolStrip1.Focus()
-            datenchcheck()
+            datencheck()
             Kopfzeile = combo1.Text + " " + Bezeichnung.Text
             Rechenart = 1
-            ' datenok is read right after datenchcheck. On failure the wait cursor is reset,
+            ' datenok is read right after datencheck. On failure the wait cursor is reset,
             ' because the exit skips the reset at the end.
             If datenok = False Then
                 Cursor = Cursors.Default
