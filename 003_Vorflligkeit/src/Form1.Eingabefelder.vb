@@ -397,7 +397,7 @@ Partial Public Class Form1
     ''' <summary>
     ''' Bezeichnung is plain text, so an empty value is kept and not replaced by 0.
     ''' </summary>
-    Private Sub TextBox_lostfocus_2(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bezeichnung.LostFocus
+    Private Sub Bezeichnung_lostfocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Bezeichnung.LostFocus
         Try
             tb = sender
             If wertalt <> tb.Text Then
@@ -461,7 +461,7 @@ Partial Public Class Form1
     ''' it cannot be opened when combo1 index 2 is selected or RadioButton6 is checked, and the
     ''' switch is cancelled with a hint in the status bar.
     ''' </summary>
-    Private Sub tabc_deselecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabC.Selecting
+    Private Sub tabc_selecting(ByVal sender As Object, ByVal e As System.Windows.Forms.TabControlCancelEventArgs) Handles TabC.Selecting
         ' Every tab switch resets the status bar colour.
         TTs.BackColor = Color.Empty
         If TabC.SelectedIndex = 1 Then

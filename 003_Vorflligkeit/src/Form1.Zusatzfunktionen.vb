@@ -265,7 +265,7 @@ Partial Public Class Form1
 #End Region
 
 
-    Private Sub Button1_Click_1(sender As System.Object, e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As System.Object, e As System.EventArgs) Handles Button1.Click
         Try
             ' The cursor is reset on both the success and the failure path.
             Me.Cursor = Cursors.WaitCursor
@@ -320,7 +320,7 @@ Partial Public Class Form1
         End Try
     End Sub
 
-    Private Sub HilfeToolStripMenuItem_Click_1(sender As System.Object, e As System.EventArgs) Handles HilfeToolStripMenuItem.Click
+    Private Sub HilfeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles HilfeToolStripMenuItem.Click
         ' Raises the form's help request as an F1 press does, so HelpProvider1 shows the help
         ' (under Mono, sending the key "{F1}" types a "p" into the focused field).
         OnHelpRequested(New HelpEventArgs(MousePosition))
