@@ -45,9 +45,9 @@ Partial Public Class Form1
                         For j = fg.Cols.Fixed To fg.Cols.Count - 1
                             fg.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fg, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fg, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 3 Then
@@ -64,9 +64,9 @@ Partial Public Class Form1
                         For j = fgV.Cols.Fixed To fgV.Cols.Count - 1
                             fgV.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgV, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fgV, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 5 Then
@@ -83,9 +83,9 @@ Partial Public Class Form1
                         For j = fgRAP.Cols.Fixed To fgRAP.Cols.Count - 1
                             fgRAP.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgRAP, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fgRAP, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 6 Then
@@ -104,9 +104,9 @@ Partial Public Class Form1
                         Next
                         ' Like the result summary, this grid goes through FlexPdfCreator with
                         ' False and Save(0). The other schedules use True and Save(1).
-                        Dim ExcelSave As New FlexPdfCreator(fgEfftableau, Kopfzeile, Fußzeile, False)
+                        Dim PdfExport As New FlexPdfCreator(fgEfftableau, Kopfzeile, Fußzeile, False)
                         'Ausdruck starten:
-                        ExcelSave.Save(0)
+                        PdfExport.Save(0)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 7 Then
@@ -123,9 +123,9 @@ Partial Public Class Form1
                         For j = fgBarwerttableau.Cols.Fixed To fgBarwerttableau.Cols.Count - 1
                             fgBarwerttableau.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgBarwerttableau, Kopfzeile, Fußzeile, False)
+                        Dim PdfExport As New FlexPdfCreator(fgBarwerttableau, Kopfzeile, Fußzeile, False)
                         'Ausdruck starten:
-                        ExcelSave.Save(0)
+                        PdfExport.Save(0)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 8 Then
@@ -142,9 +142,9 @@ Partial Public Class Form1
                         For j = fgS.Cols.Fixed To fgS.Cols.Count - 1
                             fgS.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgS, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fgS, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     ElseIf Combo6.SelectedIndex = 9 Then
@@ -161,9 +161,9 @@ Partial Public Class Form1
                         For j = fgSt.Cols.Fixed To fgSt.Cols.Count - 1
                             fgSt.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgSt, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fgSt, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     Else
@@ -180,9 +180,9 @@ Partial Public Class Form1
                         For j = fgD.Cols.Fixed To fgD.Cols.Count - 1
                             fgD.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                         Next
-                        Dim ExcelSave As New FlexPdfCreator(fgD, Kopfzeile, Fußzeile, True)
+                        Dim PdfExport As New FlexPdfCreator(fgD, Kopfzeile, Fußzeile, True)
                         'Ausdruck starten:
-                        ExcelSave.Save(1)
+                        PdfExport.Save(1)
                         'Cursor-Icon reaktivieren:
                         Me.Cursor = Cursors.Default
                     End If
@@ -223,9 +223,9 @@ Partial Public Class Form1
                 For j = fgErgebnisKurz.Cols.Fixed To fgErgebnisKurz.Cols.Count - 1
                     fgErgebnisKurz.Cols(j).UserData = IIf(CBool(j Mod m), Nothing, "*")
                 Next
-                Dim ExcelSave As New FlexPdfCreator(fgErgebnisKurz, Kopfzeile, Fußzeile, False)
+                Dim PdfExport As New FlexPdfCreator(fgErgebnisKurz, Kopfzeile, Fußzeile, False)
                 'Ausdruck starten:
-                ExcelSave.Save(0)
+                PdfExport.Save(0)
                 'Cursor-Icon reaktivieren:
                 Me.Cursor = Cursors.Default
             Catch
