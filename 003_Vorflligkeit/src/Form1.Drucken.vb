@@ -135,12 +135,12 @@ Partial Public Class Form1
                         .Landscape = True
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text
-                    ' Only Druckart 1 passes 16; Druckart 2 passes 8. The preview dialog is set up
-                    ' above in both cases.
+                    ' Only Druckart 1 passes ShowPreviewDialog, Druckart 2 ShowPageSetupDialog. The
+                    ' preview dialog is set up above in both cases.
                     If Druckart = 1 Then
-                        fg.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fg.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fg.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fg.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 3 Then
                     Doc = fgV.PrintParameters.PrintDocument
@@ -160,9 +160,9 @@ Partial Public Class Form1
                     ' or print and PDF headers differ.
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " " & Combo9.Text
                     If Druckart = 1 Then
-                        fgV.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgV.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgV.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgV.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 4 Then
                     Doc = fgDis.PrintParameters.PrintDocument
@@ -180,9 +180,9 @@ Partial Public Class Form1
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " " & Combo9.Text
                     If Druckart = 1 Then
-                        fgDis.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgDis.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgDis.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgDis.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 5 Then
                     Doc = fgRAP.PrintParameters.PrintDocument
@@ -200,9 +200,9 @@ Partial Public Class Form1
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " : Disagioabgrenzung"
                     If Druckart = 1 Then
-                        fgRAP.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgRAP.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgRAP.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgRAP.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 6 Then
                     Doc = fgEfftableau.PrintParameters.PrintDocument
@@ -222,9 +222,9 @@ Partial Public Class Form1
                     ' current culture, unlike Barwert and BWzi below.
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " : Effektivzinssatz : " & effzi & " % / " & effmethode
                     If Druckart = 1 Then
-                        fgEfftableau.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgEfftableau.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgEfftableau.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgEfftableau.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 7 Then
                     Doc = fgBarwerttableau.PrintParameters.PrintDocument
@@ -245,9 +245,9 @@ Partial Public Class Form1
                     ' German settings.
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " : Barwert : " & Format(Barwert, "###,#0.00") & " € / " & Format(BWzi, "###,#0.00000") & "% /" & BerechnenButton.Combo5.Text
                     If Druckart = 1 Then
-                        fgBarwerttableau.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgBarwerttableau.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgBarwerttableau.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgBarwerttableau.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 8 Then
                     Doc = fgS.PrintParameters.PrintDocument
@@ -265,9 +265,9 @@ Partial Public Class Form1
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text
                     If Druckart = 1 Then
-                        fgS.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgS.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgS.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgS.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 ElseIf Combo6.SelectedIndex = 9 Then
                     Doc = fgSt.PrintParameters.PrintDocument
@@ -285,9 +285,9 @@ Partial Public Class Form1
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text & " : Steuerersparnis : " & Format(Steuerersparnis, "###,#0.00 €")
                     If Druckart = 1 Then
-                        fgSt.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgSt.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgSt.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgSt.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 Else
                     Doc = fgD.PrintParameters.PrintDocument
@@ -305,9 +305,9 @@ Partial Public Class Form1
                     End With
                     Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text
                     If Druckart = 1 Then
-                        fgD.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                        fgD.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                     Else
-                        fgD.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                        fgD.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                     End If
                 End If
             Else
@@ -325,11 +325,11 @@ Partial Public Class Form1
                     .Landscape = False
                 End With
                 Kopfzeile = Kopfzeile & vbLf & combo1.Text & " " & Bezeichnung.Text
-                ' In this branch the flag 16 belongs to Druckart 3 rather than 1.
+                ' In this branch ShowPreviewDialog belongs to Druckart 3 rather than 1.
                 If Druckart = 3 Then
-                    fgErgebnisKurz.PrintGrid(docname, 16, Kopfzeile, Fußzeile)
+                    fgErgebnisKurz.PrintGrid(docname, PrintGridFlags.ShowPreviewDialog, Kopfzeile, Fußzeile)
                 Else
-                    fgErgebnisKurz.PrintGrid(docname, 8, Kopfzeile, Fußzeile) ' Tabelle ohne Dialog drucken
+                    fgErgebnisKurz.PrintGrid(docname, PrintGridFlags.ShowPageSetupDialog, Kopfzeile, Fußzeile) ' Tabelle ohne Vorschau drucken
                 End If
             End If
             TTs.BackColor = Color.Empty
