@@ -62,11 +62,8 @@ Partial Public Class Form1
     End Sub
     Public Sub fgAusz_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgAusz.KeyPressEdit
         Dim ret As Integer
-        Dim laen As Integer
-        Dim erg
         Try
 
-            erg = Asc(e.KeyChar)
             If e.Col = 1 Then
                 ' The date column takes digits, the dot, Delete (127) and Backspace (8). Any other
                 ' key is swallowed by setting Handled and replacing the key with ChrW(0).
@@ -94,7 +91,6 @@ Partial Public Class Form1
                             e.KeyChar = Microsoft.VisualBasic.ChrW(0)
                             Exit Sub
                         End If
-                        laen = Len(inhalt)
                         For ret = 0 To Len(inhalt) - 1 Step 1
                             If inhalt.Substring(ret, 1) = "," Then
                                 e.Handled = True
@@ -176,10 +172,7 @@ Partial Public Class Form1
     End Sub
     Public Sub fgWZins_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgWZins.KeyPressEdit
         Dim ret As Integer
-        Dim laen As Integer
-        Dim erg
         Try
-            erg = Asc(e.KeyChar)
             If e.Col = 1 Then
                 ' Column 1 takes no typing; every key is swallowed.
                 e.Handled = True
@@ -195,7 +188,6 @@ Partial Public Class Form1
                             e.KeyChar = Microsoft.VisualBasic.ChrW(0)
                             Exit Sub
                         End If
-                        laen = Len(inhalt)
                         For ret = 0 To Len(inhalt) - 1 Step 1
                             If inhalt.Substring(ret, 1) = "," Then
                                 e.Handled = True
@@ -258,10 +250,7 @@ Partial Public Class Form1
 
     Public Sub fgSteu_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgSteu.KeyPressEdit
         Dim ret As Integer
-        Dim laen As Integer
-        Dim erg
         Try
-            erg = Asc(e.KeyChar)
             If e.Col = 1 Then
                 ' The year column takes digits, Delete and Backspace only.
                 If e.KeyChar = "0" Or e.KeyChar = "1" Or e.KeyChar = "2" Or e.KeyChar = "3" Or _
@@ -281,7 +270,6 @@ Partial Public Class Form1
                             e.KeyChar = Microsoft.VisualBasic.ChrW(0)
                             Exit Sub
                         End If
-                        laen = Len(inhalt)
                         For ret = 0 To Len(inhalt) - 1 Step 1
                             If inhalt.Substring(ret, 1) = "," Then
                                 e.Handled = True

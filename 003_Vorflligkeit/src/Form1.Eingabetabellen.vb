@@ -24,9 +24,7 @@ Partial Public Class Form1
     End Sub
     Public Sub fgzins_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgzins.KeyPressEdit
         Try
-            Dim ax, bx As Integer
-            Dim czx As Object
-            czx = Asc(e.KeyChar)
+            Dim ax As Integer
             If e.Col = 1 Then
                 ' Date columns take digits and dots only; Chr(127) and Chr(8) let delete and
                 ' backspace through.
@@ -49,7 +47,6 @@ Partial Public Class Form1
                         e.KeyChar = ""
                         Exit Sub
                     End If
-                    bx = Len(inhalt)
                     For ax = 0 To Len(inhalt) - 1
                         If inhalt.Substring(ax, 1) = "," Then
                             e.Handled = True
@@ -139,9 +136,7 @@ Partial Public Class Form1
     End Sub
     Public Sub fgstilg_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgstilg.KeyPressEdit
         Try
-            Dim ax, bx As Integer
-            Dim czx As Object
-            czx = Asc(e.KeyChar)
+            Dim ax As Integer
             If e.Col = 1 Then
                 If (e.KeyChar <> "." And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" _
                         And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(8)) Then
@@ -159,7 +154,6 @@ Partial Public Class Form1
                         e.KeyChar = ""
                         Exit Sub
                     End If
-                    bx = Len(inhalt)
                     For ax = 0 To Len(inhalt) - 1
                         If inhalt.Substring(ax, 1) = "," Then
                             e.Handled = True
@@ -255,9 +249,7 @@ Partial Public Class Form1
     End Sub
     Public Sub fggebühr_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fggebühr.KeyPressEdit
         Try
-            Dim ax, bx As Integer
-            Dim czx As Object
-            czx = Asc(e.KeyChar)
+            Dim ax As Integer
             If e.Col = 1 Then
                 If (e.KeyChar <> "." And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" _
                         And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(8)) Then
@@ -277,7 +269,6 @@ Partial Public Class Form1
                         e.KeyChar = ""
                         Exit Sub
                     End If
-                    bx = Len(inhalt)
                     For ax = 0 To Len(inhalt) - 1
                         If inhalt.Substring(ax, 1) = "," Then
                             e.Handled = True
@@ -353,9 +344,7 @@ Partial Public Class Form1
     End Sub
     Public Sub fgrate_KeyPressEdit(sender As Object, e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles fgrate.KeyPressEdit
         Try
-            Dim ax, bx As Integer
-            Dim czx As Object
-            czx = Asc(e.KeyChar)
+            Dim ax As Integer
             If e.Col = 1 Then
                 If (e.KeyChar <> "." And e.KeyChar <> "0" And e.KeyChar <> "1" And e.KeyChar <> "2" And e.KeyChar <> "3" And e.KeyChar <> "4" And e.KeyChar <> "5" And e.KeyChar <> "6" And e.KeyChar <> "7" _
                         And e.KeyChar <> "8" And e.KeyChar <> "9" And e.KeyChar <> Chr(127) And e.KeyChar <> Chr(8)) Then
@@ -373,7 +362,6 @@ Partial Public Class Form1
                         e.KeyChar = ""
                         Exit Sub
                     End If
-                    bx = Len(inhalt)
                     For ax = 0 To Len(inhalt) - 1
                         If inhalt.Substring(ax, 1) = "," Then
                             e.Handled = True
