@@ -265,7 +265,7 @@ Partial Public Class Form1
             End If
 
 
-10:         If RSchuld.Text = "" Then
+            If RSchuld.Text = "" Then
                 RSchuld.Value = 0
             End If
 
