@@ -329,7 +329,7 @@ Partial Public Class Form1
     End Sub
 #End Region
 
-#Region "Zinssatz neu"
+#Region "Ratenänderung"
     Public Sub fgrate_Keydown(sender As Object, e As KeyEventArgs) Handles fgrate.KeyDown
         If e.KeyCode = Keys.Delete Then
             ' Columns 1 to 3 hold text here; the check box is column 4.

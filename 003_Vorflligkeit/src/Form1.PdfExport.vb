@@ -66,7 +66,7 @@ Partial Public Class Form1
                         ' constructor.
                         Export.Save(1)
                         Me.Cursor = Cursors.Default
-                    ElseIf Combo6.SelectedIndex = 3 Then ' Zahlungstableau vereinfacht
+                    ElseIf Combo6.SelectedIndex = 3 Then ' Vorfälligkeitstableau
                         fgV.Select(0, 0, 0, 0)
                         Dim zf As Integer
                         Dim cc As Integer
@@ -94,7 +94,7 @@ Partial Public Class Form1
                         Export.Save(1)
                         Me.Cursor = Cursors.Default
 
-                    ElseIf Combo6.SelectedIndex = 4 Then ' Zahltagtableau
+                    ElseIf Combo6.SelectedIndex = 4 Then ' Disagioerstattung
 
                         fgDis.Select(0, 0, 0, 0)
                         Dim zf As Integer
@@ -121,7 +121,7 @@ Partial Public Class Form1
                         Export = New FlexPdfCreator(fgDis, Kopfzeile, Fußzeile)
                         Export.Save(1)
                         Me.Cursor = Cursors.Default
-                    ElseIf Combo6.SelectedIndex = 5 Then ' Prolongationstableau
+                    ElseIf Combo6.SelectedIndex = 5 Then ' Abgrenzungstableau
 
                         fgRAP.Select(0, 0, 0, 0)
                         Dim zf As Integer

@@ -6,7 +6,7 @@ Imports System.Math
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Exceltabelle erstellen whatever"
+#Region "Exceltabelle erstellen"
     ''' <summary>
     ''' Exports the table chosen in Combo6 to Excel_Speicherort, with a footer built from the
     ''' settings grid fgVW and a header built for each table. Any exception ends the export and is
@@ -59,19 +59,19 @@ Partial Public Class Form1
             ' Indexes 0 and 2 share grid fg. Index 1 and any index outside 0 to 9 fall through to
             ' fgD.
             If Combo6.SelectedIndex = 0 Or Combo6.SelectedIndex = 2 Then
-                'zinsstruktur
+                'Tilgungsplan
                 Kopfzeile = "&L" & Kopfzeile & vbCr & combo1.Text & " " & Bezeichnung.Text
                 ' The column stays typed as Date after the export, because nothing resets it.
                 fg.Cols(2).DataType = GetType(Date)
                 ExcelExport1.Excel_Export(fg, Excel_Speicherort, True)
 
             ElseIf Combo6.SelectedIndex = 3 Then
-                'Volltilgung
+                'Vorfälligkeitsentschädigung
                 Kopfzeile = "&L" & Kopfzeile & vbCr & combo1.Text & " " & Bezeichnung.Text & " " & Combo9.Text
                 fgV.Cols(1).DataType = GetType(Date)
                 ExcelExport1.Excel_Export(fgV, Excel_Speicherort, True)
             ElseIf Combo6.SelectedIndex = 4 Then
-                'Dagramm
+                'Disagioerstattung
                 Kopfzeile = "&L" & Kopfzeile & vbCr & combo1.Text & " " & Bezeichnung.Text & " " & Combo9.Text
                 ExcelExport1.Excel_Export(fgDis, Excel_Speicherort, True)
 
@@ -91,7 +91,7 @@ Partial Public Class Form1
                 fgBarwerttableau.Cols(1).DataType = GetType(Date)
                 ExcelExport1.Excel_Export(fgBarwerttableau, Excel_Speicherort, True)
             ElseIf Combo6.SelectedIndex = 8 Then
-                'Liste Sondertilgung
+                'Tilgungsplan Standard
                 Kopfzeile = "&L" & Kopfzeile & vbCr & combo1.Text & " " & Bezeichnung.Text
                 fgS.Cols(1).DataType = GetType(Date)
                 ExcelExport1.Excel_Export(fgS, Excel_Speicherort, True)
@@ -167,7 +167,7 @@ Partial Public Class Form1
 #End Region
 
 
-#Region "Pex-presiurve Excel Datei downloaden"
+#Region "PEX-Renditen Excel Datei downloaden"
     Private Sub PEX_Datei_downloaden()
         'PEX www.pfandbrief.de/download/statistik/PEX_Renditen_ab_1987.xls
 
