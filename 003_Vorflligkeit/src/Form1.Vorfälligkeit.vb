@@ -4,7 +4,7 @@ Partial Public Class Form1
     Private Sub Vorfälligkeit_berechnen()
         Try
             Dim startdatum, enddatum As Date
-            Dim Restschuld, Restschuld_abgezinst, kreditloeser, abzinssatz As Double
+            Dim Restschuld_abgezinst As Double
             Dim datedata As Date
             Dim intervallaenge As Integer
             Dim zaehlmonate As Integer
