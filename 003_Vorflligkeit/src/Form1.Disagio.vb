@@ -7,7 +7,7 @@ Partial Public Class Form1
 
         Dim d1, d2 As Date
         Dim Tage1, Tage2 As Integer
-        Dim Tage3 As Double
+        Dim ZinsenBisKündigung As Double
         Dim Zinsen, Kumulativ, Zinstage2, rest As Double
         Dim Disagio As Object
 
@@ -29,16 +29,16 @@ Partial Public Class Form1
                     ' column 17 for the days up to termination. For example, with 15 of 30 days
                     ' and 200, the share is 100. Interest this row settles after termination is
                     ' taken out of Kumulativ again.
-                    Tage3 = Kumulativ - fg.Item(i, 15) + (Tage1 / Tage2) * (fg.Item(i - 1, 17)) + fg.Item(i - 1, 18) - fg.Item(i - 1, 17)
+                    ZinsenBisKündigung = Kumulativ - fg.Item(i, 15) + (Tage1 / Tage2) * (fg.Item(i - 1, 17)) + fg.Item(i - 1, 18) - fg.Item(i - 1, 17)
                     Exit For
                 End If
                 ' With no row date after the termination date, all interest is used up.
-                Tage3 = Kumulativ
+                ZinsenBisKündigung = Kumulativ
             Next
         Else
-            ' If the termination date is not after the credit date, Tage3 stays 0 and the whole
-            ' Disagio is refunded.
-            Tage3 = 0
+            ' If the termination date is not after the credit date, ZinsenBisKündigung stays 0 and
+            ' the whole Disagio is refunded.
+            ZinsenBisKündigung = 0
         End If
 
         Zinsen = 0
@@ -49,15 +49,15 @@ Partial Public Class Form1
         Next
         ' Refund is Disagio times the unused share of total interest. For example, 3000 * (10000 -
         ' 4000) / 10000 = 1800.
-        Disagioerstattung = Disagio * ((Zinsen - Tage3) / Zinsen)
+        Disagioerstattung = Disagio * ((Zinsen - ZinsenBisKündigung) / Zinsen)
         runden(Disagioerstattung, 2)
 
         fgDis(5, 1) = "Zinsen bis Ende Laufzeit  " & enddatum
         fgDis(5, 2) = Zinsen
         fgDis(5, 3) = 1
         fgDis(6, 1) = "Zinsen bis zur Kündigung " & Ablösetermin.Text
-        fgDis(6, 2) = Tage3
-        fgDis(6, 3) = (Tage3 / Zinsen)
+        fgDis(6, 2) = ZinsenBisKündigung
+        fgDis(6, 3) = (ZinsenBisKündigung / Zinsen)
         fgDis(7, 1) = "unverbrauchtes Disagio"
         fgDis(7, 3) = 1 - fgDis(6, 3)
         fgDis(9, 1) = "Disagio"
@@ -73,12 +73,12 @@ Partial Public Class Form1
             fgRAP.Clear()
             Dim d1, d2 As Date
             Dim Tage1, Tage2, Tage As Integer
-            Dim Tage3 As Double
+            Dim abgegrenzteZinsen As Double
             Dim i1 As Integer
             Dim Kumulativ, Zinsen, Abgrenzung, Zinstage2, rest As Double
             Dim Zinstage As Integer
             Dim Disagio As Object
-            Dim Abgrenzdatum, datum2, datum3, Graph1, Graph2, mystart As Date
+            Dim Abgrenzdatum, datum2, datum3, Periodenende, Periodenbeginn, mystart As Date
             Dim myStep As Integer
             Dim myDate As Date
             Dim range As CellRange
@@ -136,7 +136,7 @@ Partial Public Class Form1
                 rest = 0
 
                 i1 = 0
-                Graph2 = CDate(Kreditdatum.Value)
+                Periodenbeginn = CDate(Kreditdatum.Value)
                 For i = 1 To fg.Rows.Count - 1
                     ' Row i can be visited twice because of the step-back further down, so its
                     ' column 15 value is added to Kumulativ only on the first visit.
@@ -166,18 +166,18 @@ Partial Public Class Form1
 
                             ' A last row on or before the accrual date leaves nothing accrued.
                             If Tage2 <> 0 And d2 > Abgrenzdatum Then
-                                Tage3 = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
+                                abgegrenzteZinsen = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
-                                Tage3 = 0
+                                abgegrenzteZinsen = 0
                             End If
 
                             ' Kumulativ includes this row; interest it settles after the accrual date
                             ' belongs to the next period.
-                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + Tage3 Else Abgrenzung = Kumulativ + Tage3
+                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + abgegrenzteZinsen Else Abgrenzung = Kumulativ + abgegrenzteZinsen
 
                             fgRAP(j, 1) = Abgrenzdatum
                             fgRAP(j, 2) = Abgrenzung
-                            fgRAP(j, 3) = Tage3
+                            fgRAP(j, 3) = abgegrenzteZinsen
                             If j > 1 Then fgRAP(j, 4) = fgRAP(j, 2) - fgRAP(j - 1, 2) Else fgRAP(j, 4) = fgRAP(j, 2)
                             fgRAP(j, 5) = Disagio * ((Zinsen - Abgrenzung) / Zinsen)
                             runden(fgRAP(j, 5), 2)
@@ -219,22 +219,22 @@ Partial Public Class Form1
 
                             ' Interest is accrued as in the branch above.
                             If Tage2 <> 0 And d2 > Abgrenzdatum Then
-                                Tage3 = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
+                                abgegrenzteZinsen = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
-                                Tage3 = 0
+                                abgegrenzteZinsen = 0
                             End If
 
 
-                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + Tage3 Else Abgrenzung = Kumulativ + Tage3
+                            If d2 > Abgrenzdatum Then Abgrenzung = Kumulativ - fg.Item(i, 15) + abgegrenzteZinsen Else Abgrenzung = Kumulativ + abgegrenzteZinsen
 
-                            Graph1 = Abgrenzdatum
+                            Periodenende = Abgrenzdatum
                             ' Clamped so that days after enddatum use up no Disagio.
-                            If Graph1 > enddatum Then Graph1 = enddatum
-                            Call ZinstagePANGV(Graph2, Graph1, Tage)
+                            If Periodenende > enddatum Then Periodenende = enddatum
+                            Call ZinstagePANGV(Periodenbeginn, Periodenende, Tage)
 
                             fgRAP(j, 1) = Abgrenzdatum
                             fgRAP(j, 2) = Abgrenzung
-                            fgRAP(j, 3) = Tage3
+                            fgRAP(j, 3) = abgegrenzteZinsen
                             If j > 1 Then fgRAP(j, 4) = fgRAP(j, 2) - fgRAP(j - 1, 2) Else fgRAP(j, 4) = fgRAP(j, 2)
                             ' Linear use per period. For example, 3000 * 90 / 3600 = 75.
                             fgRAP(j, 6) = Disagio * Tage / Zinstage
@@ -244,7 +244,7 @@ Partial Public Class Form1
 
                             ' The end of this period becomes the start of the next one for the day
                             ' count.
-                            Graph2 = Abgrenzdatum
+                            Periodenbeginn = Abgrenzdatum
                             If j = 2 Then
                                 Abgrenzdatum = myDate
                             Else
