@@ -166,7 +166,7 @@ Partial Public Class Form1
 
                             ' A last row on or before the accrual date leaves nothing accrued.
                             If Tage2 <> 0 And d2 > Abgrenzdatum Then
-                                abgegrenzteZinsen = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
+                                abgegrenzteZinsen = (Tage1 / Tage2) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
                                 abgegrenzteZinsen = 0
                             End If
@@ -219,7 +219,7 @@ Partial Public Class Form1
 
                             ' Interest is accrued as in the branch above.
                             If Tage2 <> 0 And d2 > Abgrenzdatum Then
-                                abgegrenzteZinsen = (CDbl(Tage1) / CDbl(Tage2)) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
+                                abgegrenzteZinsen = (Tage1 / Tage2) * (fg.Item(i - 1, 17)) + (fg.Item(i - 1, 18)) - (fg.Item(i - 1, 17))
                             Else
                                 abgegrenzteZinsen = 0
                             End If

@@ -15,11 +15,8 @@ Partial Public Class Form1
     Private Sub Exceltabelle_erstellen()
         ' Exceltabelle exportieren
         Try
-            Dim Dateiname As String
 
             '########### Kopf-Fußzeile einrichten
-
-            Dateiname = Me.Dateiname
 
             '######### FUßZEILEN EINSTELLUNGEN
             ''Fußzeile ggf. löschen
