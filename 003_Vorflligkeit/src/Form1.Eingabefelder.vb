@@ -14,8 +14,8 @@ Partial Public Class Form1
                     ' Only the formats listed in zulässig are accepted, read with the current
                     ' culture. On success the cell is rewritten with CStr of the parsed date, so
                     ' every stored date has one form whichever pattern matched.
-                    loctoParseExact = Date.ParseExact(fgrate(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgrate(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = Date.ParseExact(fgrate(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgrate(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = System.Drawing.Color.Empty
                     Dim s As C1.Win.C1FlexGrid.CellRange = fgrate.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -127,8 +127,8 @@ Partial Public Class Form1
         If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fgAusz(e.Row, e.Col)) > 0 Then
-                    loctoParseExact = Date.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
-                    fgAusz(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = Date.ParseExact(fgAusz(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture, DateTimeStyles.None)
+                    fgAusz(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = System.Drawing.Color.Empty
                     Dim s As C1.Win.C1FlexGrid.CellRange = fgAusz.GetCellRange(e.Row, e.Col, e.Row, e.Col)

@@ -97,8 +97,8 @@ Partial Public Class Form1
                     ' is shown in one culture-dependent form. If that write raises CellChanged
                     ' again, the new text is parsed a second time and must itself match a format
                     ' in zulässig.
-                    loctoParseExact = Date.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                    fgzins.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = Date.ParseExact(fgzins.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                    fgzins.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim r As C1.Win.C1FlexGrid.CellRange = fgzins.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -193,8 +193,8 @@ Partial Public Class Form1
             If e.Col = 1 And e.Row > 0 Then
                 Try
                     If Len(fgstilg.Item(e.Row, e.Col)) > 0 Then
-                        loctoParseExact = Date.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                        fgstilg.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                        Prüfdatum = Date.ParseExact(fgstilg.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                        fgstilg.Item(e.Row, e.Col) = CStr(Prüfdatum)
                         TTs.Text = ""
                         TTs.BackColor = Color.Empty
                         Dim r As C1.Win.C1FlexGrid.CellRange = fgstilg.GetCellRange(e.Row, e.Col, e.Row, e.Col)
@@ -297,8 +297,8 @@ Partial Public Class Form1
         If e.Col = 1 And e.Row > 0 Then
             Try
                 If Len(fggebühr.Item(e.Row, e.Col)) > 0 Then
-                    loctoParseExact = Date.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
-                    fggebühr.Item(e.Row, e.Col) = CStr(loctoParseExact)
+                    Prüfdatum = Date.ParseExact(fggebühr.Item(e.Row, e.Col), zulässig, CultureInfo.CurrentCulture(), DateTimeStyles.None)
+                    fggebühr.Item(e.Row, e.Col) = CStr(Prüfdatum)
                     TTs.Text = ""
                     TTs.BackColor = Color.Empty
                     Dim r As C1.Win.C1FlexGrid.CellRange = fggebühr.GetCellRange(e.Row, e.Col, e.Row, e.Col)

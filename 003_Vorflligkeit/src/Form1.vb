@@ -7,7 +7,7 @@ Imports System.Drawing.Printing
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-    Dim loctoParseExact As Date
+    Dim Prüfdatum As Date
 
     ''' <summary>
     ''' These are the accepted date patterns. A single d or M matches one or two digits, while dd
