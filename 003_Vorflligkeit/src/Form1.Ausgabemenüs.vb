@@ -334,10 +334,10 @@ Partial Public Class Form1
 #Region "Dateiname und Druck"
 
 
-    Private Sub p_ButtonClick(sender As Object, e As EventArgs) Handles p.ButtonClick
+    Private Sub ToolStripDrucken_ButtonClick(sender As Object, e As EventArgs) Handles ToolStripDrucken.ButtonClick
         ' Druckart must be set before Druckformatierung and drucken. 1 is the schedule preview, 2
         ' the schedule direct print, 3 the result preview and 4 the result direct print. The
-        ' toolbar button p uses the preview.
+        ' toolbar button ToolStripDrucken uses the preview.
         Druckart = 1
         Druckformatierung()
         drucken()

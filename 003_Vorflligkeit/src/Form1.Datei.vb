@@ -17,7 +17,7 @@ Partial Public Class Form1
         Try
             GroupBox2.Visible = False
             GroupBox6.Visible = False
-            p.Enabled = False
+            ToolStripDrucken.Enabled = False
             DruckenToolStripMenuItem1.Enabled = False
             Export.Enabled = False
             ToolStripExcel.Enabled = False
@@ -29,7 +29,7 @@ Partial Public Class Form1
         Try
             GroupBox2.Visible = True
             GroupBox6.Visible = True
-            p.Enabled = True
+            ToolStripDrucken.Enabled = True
             DruckenToolStripMenuItem1.Enabled = True
             Export.Enabled = True
             ToolStripExcel.Enabled = True
@@ -71,12 +71,12 @@ Partial Public Class Form1
             MsgBox("Fehler: " & ex.Message)
         End Try
     End Sub
-    Private Sub SpeichernUnterToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SpeichernUnterToolStripMenuItem.Click
+    Private Sub SpeichernToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SpeichernToolStripMenuItem.Click
         ' Focus moves to EG before the values are collected for saving.
         EG.Focus()
         speichern()
     End Sub
-    Private Sub SpeichernUnterToolStripMenuItem1_Click(sender As System.Object, e As System.EventArgs) Handles SpeichernUnterToolStripMenuItem1.Click
+    Private Sub SpeichernUnterToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles SpeichernUnterToolStripMenuItem.Click
         speichernunter()
     End Sub
     Private Sub ToolStripButtonSpeichern_Click(sender As System.Object, e As System.EventArgs) Handles ToolStripButtonSpeichern.Click

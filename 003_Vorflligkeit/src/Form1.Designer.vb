@@ -9,8 +9,8 @@ Partial Class Form1
         Me.NeuToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ÖffnenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator1 = New System.Windows.Forms.ToolStripSeparator()
+        Me.SpeichernToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.SpeichernUnterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.SpeichernUnterToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripSeparator2 = New System.Windows.Forms.ToolStripSeparator()
         Me.DruckenToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.BeendenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -20,7 +20,7 @@ Partial Class Form1
         Me.AusschneidenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.KopierenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.EinfügenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ToolStripTextBox1 = New System.Windows.Forms.ToolStripMenuItem()
+        Me.OptionenToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.VerwaltungToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ExtrasToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.KalenderToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -35,7 +35,7 @@ Partial Class Form1
         Me.ToolStripButtonNeu = New System.Windows.Forms.ToolStripButton()
         Me.ToolStripButtonSpeichern = New System.Windows.Forms.ToolStripButton()
         Me.Berechnen = New System.Windows.Forms.ToolStripButton()
-        Me.p = New System.Windows.Forms.ToolStripSplitButton()
+        Me.ToolStripDrucken = New System.Windows.Forms.ToolStripSplitButton()
         Me.TabelleVorschauToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.TabelleDirektdruckToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ErgebnisVorschauToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
@@ -217,7 +217,7 @@ Partial Class Form1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.BearbeitenToolStripMenuItem, Me.ToolStripTextBox1, Me.ExtrasToolStripMenuItem, Me.ToolStripMenuItem2})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripMenuItem1, Me.BearbeitenToolStripMenuItem, Me.OptionenToolStripMenuItem, Me.ExtrasToolStripMenuItem, Me.ToolStripMenuItem2})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(1000, 24)
@@ -226,7 +226,7 @@ Partial Class Form1
         '
         'ToolStripMenuItem1
         '
-        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NeuToolStripMenuItem, Me.ÖffnenToolStripMenuItem, Me.ToolStripSeparator1, Me.SpeichernUnterToolStripMenuItem, Me.SpeichernUnterToolStripMenuItem1, Me.ToolStripSeparator2, Me.DruckenToolStripMenuItem1, Me.BeendenToolStripMenuItem})
+        Me.ToolStripMenuItem1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.NeuToolStripMenuItem, Me.ÖffnenToolStripMenuItem, Me.ToolStripSeparator1, Me.SpeichernToolStripMenuItem, Me.SpeichernUnterToolStripMenuItem, Me.ToolStripSeparator2, Me.DruckenToolStripMenuItem1, Me.BeendenToolStripMenuItem})
         Me.ToolStripMenuItem1.Name = "ToolStripMenuItem1"
         Me.ToolStripMenuItem1.Text = "Datei"
         '
@@ -244,15 +244,15 @@ Partial Class Form1
         '
         Me.ToolStripSeparator1.Name = "ToolStripSeparator1"
         '
+        'SpeichernToolStripMenuItem
+        '
+        Me.SpeichernToolStripMenuItem.Name = "SpeichernToolStripMenuItem"
+        Me.SpeichernToolStripMenuItem.Text = "Speichern"
+        '
         'SpeichernUnterToolStripMenuItem
         '
         Me.SpeichernUnterToolStripMenuItem.Name = "SpeichernUnterToolStripMenuItem"
-        Me.SpeichernUnterToolStripMenuItem.Text = "Speichern"
-        '
-        'SpeichernUnterToolStripMenuItem1
-        '
-        Me.SpeichernUnterToolStripMenuItem1.Name = "SpeichernUnterToolStripMenuItem1"
-        Me.SpeichernUnterToolStripMenuItem1.Text = "Speichern unter"
+        Me.SpeichernUnterToolStripMenuItem.Text = "Speichern unter"
         '
         'ToolStripSeparator2
         '
@@ -298,11 +298,11 @@ Partial Class Form1
         Me.EinfügenToolStripMenuItem.Name = "EinfügenToolStripMenuItem"
         Me.EinfügenToolStripMenuItem.Text = "Einfügen"
         '
-        'ToolStripTextBox1
+        'OptionenToolStripMenuItem
         '
-        Me.ToolStripTextBox1.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VerwaltungToolStripMenuItem})
-        Me.ToolStripTextBox1.Name = "ToolStripTextBox1"
-        Me.ToolStripTextBox1.Text = "Optionen"
+        Me.OptionenToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.VerwaltungToolStripMenuItem})
+        Me.OptionenToolStripMenuItem.Name = "OptionenToolStripMenuItem"
+        Me.OptionenToolStripMenuItem.Text = "Optionen"
         '
         'VerwaltungToolStripMenuItem
         '
@@ -358,7 +358,7 @@ Partial Class Form1
         '
         'ToolStrip1
         '
-        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonNeu, Me.ToolStripButtonSpeichern, Me.Berechnen, Me.p, Me.Export, Me.ToolStripExcel, Me.ToolStripButton1, Me.ToolStripButton2})
+        Me.ToolStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ToolStripButtonNeu, Me.ToolStripButtonSpeichern, Me.Berechnen, Me.ToolStripDrucken, Me.Export, Me.ToolStripExcel, Me.ToolStripButton1, Me.ToolStripButton2})
         Me.ToolStrip1.Location = New System.Drawing.Point(0, 24)
         Me.ToolStrip1.Name = "ToolStrip1"
         Me.ToolStrip1.Size = New System.Drawing.Size(1000, 25)
@@ -380,11 +380,11 @@ Partial Class Form1
         Me.Berechnen.Name = "Berechnen"
         Me.Berechnen.Text = "Berechnen"
         '
-        'p
+        'ToolStripDrucken
         '
-        Me.p.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TabelleVorschauToolStripMenuItem, Me.TabelleDirektdruckToolStripMenuItem, Me.ErgebnisVorschauToolStripMenuItem, Me.ERgebnisDirektdruckToolStripMenuItem})
-        Me.p.Name = "p"
-        Me.p.Text = "Drucken"
+        Me.ToolStripDrucken.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.TabelleVorschauToolStripMenuItem, Me.TabelleDirektdruckToolStripMenuItem, Me.ErgebnisVorschauToolStripMenuItem, Me.ERgebnisDirektdruckToolStripMenuItem})
+        Me.ToolStripDrucken.Name = "ToolStripDrucken"
+        Me.ToolStripDrucken.Text = "Drucken"
         '
         'TabelleVorschauToolStripMenuItem
         '
@@ -1671,8 +1671,8 @@ Partial Class Form1
     Friend WithEvents NeuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ÖffnenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents SpeichernToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents SpeichernUnterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents SpeichernUnterToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents DruckenToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents BeendenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -1682,7 +1682,7 @@ Partial Class Form1
     Friend WithEvents AusschneidenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents KopierenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents EinfügenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents ToolStripTextBox1 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OptionenToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents VerwaltungToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExtrasToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents KalenderToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

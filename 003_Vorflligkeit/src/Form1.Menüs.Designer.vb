@@ -4,7 +4,7 @@ Partial Class Form1
     Friend WithEvents Export As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents TabelleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ErgebnisToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents p As System.Windows.Forms.ToolStripSplitButton
+    Friend WithEvents ToolStripDrucken As System.Windows.Forms.ToolStripSplitButton
     Friend WithEvents TabelleVorschauToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents TabelleDirektdruckToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ErgebnisVorschauToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem

@@ -582,7 +582,7 @@ Public Class VorfaelligkeitTests
                    F.Bezeichnung.Text = "Wohnung Köln"
                    F.QE.Text = "Notiz: Bank Müller" & vbLf & "Zeile 2"
                    Ui.Dateidialog(pfad)
-                   F.SpeichernUnterToolStripMenuItem1.PerformClick()
+                   F.SpeichernUnterToolStripMenuItem.PerformClick()
                    Assert.EndsWith(pfad, F.Text)
                    F.NeuToolStripMenuItem.PerformClick()
                    Assert.Equal({"", "", 0.0}, {F.Bezeichnung.Text, F.QE.Text, CDbl(F.zins.Value)})
@@ -631,7 +631,7 @@ Public Class VorfaelligkeitTests
                                      direkt = v Is Nothing
                                      If v IsNot Nothing Then d.Close() Else Ui.Alle(d).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
                                  End Sub
-                   F.p.PerformButtonClick()
+                   F.ToolStripDrucken.PerformButtonClick()
                    Assert.Equal(vbLf & "Annuitätendarlehen Haus", Module1.Kopfzeile)
                    Assert.EndsWith(vbLf & "© ALLEVIO Verlag" & vbLf & Format(Today, "d") & vbTab & vbTab & "Seite {0} / {1}", Module1.Fußzeile)
                    F.TabelleDirektdruckToolStripMenuItem.PerformClick()
@@ -869,7 +869,7 @@ Public Class VorfaelligkeitTests
                    For i = 1 To 12 : G("fgWZins")(i, 2) = CStr(i / 4) : Next
                    Dim vorher = Eingaben()
                    Ui.Dateidialog(pfad)
-                   F.SpeichernUnterToolStripMenuItem1.PerformClick()
+                   F.SpeichernUnterToolStripMenuItem.PerformClick()
                    F.NeuToolStripMenuItem.PerformClick()
                    Assert.NotEqual(vorher, Eingaben())
                    Ui.Dateidialog(pfad)
