@@ -11,7 +11,7 @@ Imports System.Math
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
-#Region "Variablen definieren"
+#Region "Fußzeile PDF"
 
     Private Sub Druckformatierung_pdf()
         Try

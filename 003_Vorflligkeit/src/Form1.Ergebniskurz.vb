@@ -287,7 +287,7 @@ Partial Public Class Form1
             ' effective rate. The second call runs after ergebnisanzeige with hiSt True, so the
             ' rate is computed from the values current at that point.
             hiSt = False
-            ergebniskurz(fg)                                        'Vorfälligkeit berechnen
+            ergebniskurz(fg)                                        'Ergebniswerte ohne Effektivzins
             hiSt = True 'für Effektivzinsberechnung gem. Vergleich
             einblenden()
             ergebnisanzeige()                       'Anzeige Ergebniswerte
