@@ -318,8 +318,7 @@ Partial Public Class Form1
     End Sub
 
     Private Sub HilfeToolStripMenuItem_Click(sender As System.Object, e As System.EventArgs) Handles HilfeToolStripMenuItem.Click
-        ' Raises the form's help request as an F1 press does, so HelpProvider1 shows the help
-        ' (under Mono, sending the key "{F1}" types a "p" into the focused field).
+        ' Raises the form's help request as an F1 press does, so HelpProvider1 shows the help.
         OnHelpRequested(New HelpEventArgs(MousePosition))
     End Sub
 End Class
